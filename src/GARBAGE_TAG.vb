@@ -1,0 +1,180 @@
+''' <summary>
+''' &amp;H3B0 is 944 bytes. That is 320 bytes of fixed object fields, plus five block fields at 12
+''' bytes each (380 so far), plus 564 bytes of item fields. Adding, removing or resizing any
+''' top-level field changes this total, so this value and HeaderLength must change together.
+''' </summary>
+<Tag("garbage", "garb", "item", "obje", 1, &H3B0)>
+Public Class GARBAGE_TAG
+    Inherits HaloTag
+    ''' <summary>
+    ''' These constants repeat the Tag attribute's arguments and must stay equal to them.
+    ''' </summary>
+    Public Const Extension As String = "garbage"
+    Public Const FourCC As String = "garb"
+    Public Const ParentFourCC As String = "item"
+    Public Const GrandParentFourCC As String = "obje"
+    Public Const Version As Short = 1
+    Public Const HeaderLength As Integer = &H3B0
+#Region " Garbage tag "
+    ''' <summary>
+    ''' Fields are listed in on-disk order, so inserting or moving one shifts every later offset.
+    ''' The size argument depends on the field type: it is a byte count for Padding, TagReference
+    ''' and String, a value count for numeric fields (3 for Float3), and the element size in bytes
+    ''' for Block.
+    ''' </summary>
+    <TagField("", 2, TagFieldAttribute.FieldType.Padding)> Public padding As Byte()
+    <TagField("flags", 1, TagFieldAttribute.FieldType.WordFlags)> Public flags As Short
+    <TagField("bounding radius:world units", 1, TagFieldAttribute.FieldType.Float1)> Public bounding_radius As Single
+    <TagField("bounding offset", 3, TagFieldAttribute.FieldType.Float3)> Public bounding_offset As Single()
+    <TagField("origin offset", 3, TagFieldAttribute.FieldType.Float3)> Public origin_offset As Single()
+    <TagField("acceleration scale:[0,+inf]", 1, TagFieldAttribute.FieldType.Float1)> Public acceleration_scale As Single
+    <TagField("", 4, TagFieldAttribute.FieldType.Padding)> Public padding_1 As Byte()
+    <TagField("model", 16, TagFieldAttribute.FieldType.TagReference)> Public model As New TAG_REFERENCE
+    <TagField("animation graph", 16, TagFieldAttribute.FieldType.TagReference)> Public animation_graph As New TAG_REFERENCE
+    <TagField("", 40, TagFieldAttribute.FieldType.Padding)> Public padding_2 As Byte()
+    <TagField("collision model", 16, TagFieldAttribute.FieldType.TagReference)> Public collision_model As New TAG_REFERENCE
+    <TagField("physics", 16, TagFieldAttribute.FieldType.TagReference)> Public physics As New TAG_REFERENCE
+    <TagField("modifier shader", 16, TagFieldAttribute.FieldType.TagReference)> Public modifier_shader As New TAG_REFERENCE
+    <TagField("creation effect", 16, TagFieldAttribute.FieldType.TagReference)> Public creation_effect As New TAG_REFERENCE
+    <TagField("", 84, TagFieldAttribute.FieldType.Padding)> Public padding_3 As Byte()
+    <TagField("render bounding radius:world units", 1, TagFieldAttribute.FieldType.Float1)> Public render_bounding_radius As Single
+    <TagField("A in", 1, TagFieldAttribute.FieldType.Enum)> Public A_in As Short
+    <TagField("B in", 1, TagFieldAttribute.FieldType.Enum)> Public B_in As Short
+    <TagField("C in", 1, TagFieldAttribute.FieldType.Enum)> Public C_in As Short
+    <TagField("D in", 1, TagFieldAttribute.FieldType.Enum)> Public D_in As Short
+    <TagField("", 44, TagFieldAttribute.FieldType.Padding)> Public padding_4 As Byte()
+    <TagField("hud text message index", 1, TagFieldAttribute.FieldType.Short1)> Public hud_text_message_index As Short
+    <TagField("forced shader permuation index", 1, TagFieldAttribute.FieldType.Short1)> Public forced_shader_permuation_index As Short
+    ''' <summary>
+    ''' Each element is 72 bytes: a 16-byte reference, a 32-byte marker, three 2-byte enums, then 2
+    ''' and 16 bytes of padding.
+    ''' </summary>
+    <TagField("attachments", 72, TagFieldAttribute.FieldType.Block)> Public attachments As List(Of ATTACHMENTS_BLOCK)
+
+    Public Class ATTACHMENTS_BLOCK
+        <TagField("type^", 16, TagFieldAttribute.FieldType.TagReference)> Public type As New TAG_REFERENCE
+        <TagField("marker", 32, TagFieldAttribute.FieldType.String)> Public marker As String
+        <TagField("primary scale", 1, TagFieldAttribute.FieldType.Enum)> Public primary_scale As Short
+        <TagField("secondary scale", 1, TagFieldAttribute.FieldType.Enum)> Public secondary_scale As Short
+        <TagField("change color", 1, TagFieldAttribute.FieldType.Enum)> Public change_color As Short
+        <TagField("", 2, TagFieldAttribute.FieldType.Padding)> Public padding As Byte()
+        <TagField("", 16, TagFieldAttribute.FieldType.Padding)> Public padding_1 As Byte()
+
+    End Class
+
+    <TagField("widgets", 32, TagFieldAttribute.FieldType.Block)> Public widgets As List(Of WIDGETS_BLOCK)
+
+    ''' <summary>
+    ''' Each element is 32 bytes: a 16-byte reference followed by 16 bytes of padding.
+    ''' </summary>
+    Public Class WIDGETS_BLOCK
+        <TagField("reference^", 16, TagFieldAttribute.FieldType.TagReference)> Public reference As New TAG_REFERENCE
+        <TagField("", 16, TagFieldAttribute.FieldType.Padding)> Public padding As Byte()
+
+    End Class
+
+    ''' <summary>
+    ''' Each element is 360 bytes: 60 bytes of values, 252 and 16 bytes of padding, then the 32-byte
+    ''' usage string.
+    ''' </summary>
+    <TagField("functions", 360, TagFieldAttribute.FieldType.Block)> Public functions As List(Of FUNCTIONS_BLOCK)
+
+    Public Class FUNCTIONS_BLOCK
+        <TagField("flags", 1, TagFieldAttribute.FieldType.DWordFlags)> Public flags As Integer
+        <TagField("period:seconds", 1, TagFieldAttribute.FieldType.Float1)> Public period As Single
+        <TagField("scale period by", 1, TagFieldAttribute.FieldType.Enum)> Public scale_period_by As Short
+        ''' <summary>
+        ''' The leading underscore is needed because Function is a reserved word in Visual Basic.
+        ''' </summary>
+        <TagField("function", 1, TagFieldAttribute.FieldType.Enum)> Public _function As Short
+        <TagField("scale function by", 1, TagFieldAttribute.FieldType.Enum)> Public scale_function_by As Short
+        <TagField("wobble function", 1, TagFieldAttribute.FieldType.Enum)> Public wobble_function As Short
+        <TagField("wobble period:seconds", 1, TagFieldAttribute.FieldType.Float1)> Public wobble_period As Single
+        <TagField("wobble magnitude:percent", 1, TagFieldAttribute.FieldType.Float1)> Public wobble_magnitude As Single
+        <TagField("square wave threshold", 1, TagFieldAttribute.FieldType.Float1)> Public square_wave_threshold As Single
+        <TagField("step count", 1, TagFieldAttribute.FieldType.Short1)> Public step_count As Short
+        <TagField("map to", 1, TagFieldAttribute.FieldType.Enum)> Public map_to As Short
+        <TagField("sawtooth count", 1, TagFieldAttribute.FieldType.Short1)> Public sawtooth_count As Short
+        <TagField("add", 1, TagFieldAttribute.FieldType.Enum)> Public _add As Short
+        <TagField("scale result by", 1, TagFieldAttribute.FieldType.Enum)> Public scale_result_by As Short
+        <TagField("bounds mode", 1, TagFieldAttribute.FieldType.Enum)> Public bounds_mode As Short
+        <TagField("bounds", 2, TagFieldAttribute.FieldType.Float2)> Public bounds As Single() 'low|hi
+        <TagField("", 4, TagFieldAttribute.FieldType.Padding)> Public padding As Byte()
+        <TagField("", 2, TagFieldAttribute.FieldType.Padding)> Public padding_1 As Byte()
+        <TagField("turn off with", 1, TagFieldAttribute.FieldType.Short1)> Public turn_off_with As Short
+        <TagField("scale by", 1, TagFieldAttribute.FieldType.Float1)> Public scale_by As Single
+        <TagField("", 252, TagFieldAttribute.FieldType.Padding)> Public padding_2 As Byte()
+        <TagField("", 16, TagFieldAttribute.FieldType.Padding)> Public padding_3 As Byte()
+        <TagField("usage", 32, TagFieldAttribute.FieldType.String)> Public usage As String
+    End Class
+
+    ''' <summary>
+    ''' Each element is 44 bytes: 2+2+4+12+12 = 32 bytes of fixed fields, plus 12 for the nested
+    ''' permutations block field. So a block field takes 12 bytes in its parent, whatever its
+    ''' element size.
+    ''' </summary>
+    <TagField("change colors", 44, TagFieldAttribute.FieldType.Block)> Public change_colors As List(Of CHANGE_COLORS_BLOCK)
+
+    Public Class CHANGE_COLORS_BLOCK
+        <TagField("darken by", 1, TagFieldAttribute.FieldType.Enum)> Public darken_by As Short
+        <TagField("scale by", 1, TagFieldAttribute.FieldType.Enum)> Public scale_by As Short
+        <TagField("scale flags", 1, TagFieldAttribute.FieldType.DWordFlags)> Public scale_flags As Integer
+        <TagField("color lower bound", 3, TagFieldAttribute.FieldType.Float3)> Public color_lower_bound As Single()
+        <TagField("color upper bound", 3, TagFieldAttribute.FieldType.Float3)> Public color_upper_bound As Single()
+        <TagField("permutations", 28, TagFieldAttribute.FieldType.Block)> Public permutations As List(Of PERMUTATIONS_BLOCK)
+
+        ''' <summary>
+        ''' Each element is 28 bytes: a 4-byte weight plus two 3-float colours of 12 bytes each.
+        ''' </summary>
+        Public Class PERMUTATIONS_BLOCK
+            <TagField("weight", 1, TagFieldAttribute.FieldType.Float1)> Public weight As Single
+            <TagField("color lower bound", 3, TagFieldAttribute.FieldType.Float3)> Public color_lower_bound As Single()
+            <TagField("color upper bound", 3, TagFieldAttribute.FieldType.Float3)> Public color_upper_bound As Single()
+
+        End Class
+    End Class
+
+    ''' <summary>
+    ''' Each element is 8 bytes: two shorts and one 4-byte tag index.
+    ''' </summary>
+    <TagField("predicted resources", 8, TagFieldAttribute.FieldType.Block)> Public predicted_resources As List(Of PREDICTED_RESOURCES_BLOCK)
+
+    Public Class PREDICTED_RESOURCES_BLOCK
+        <TagField("type", 1, TagFieldAttribute.FieldType.Enum)> Public type As Short
+        <TagField("resource index", 1, TagFieldAttribute.FieldType.Short1)> Public resource_index As Short
+        <TagField("tag index", 1, TagFieldAttribute.FieldType.Int1)> Public tag_index As Integer
+    End Class
+#End Region
+#Region " Garbage item "
+    ''' <summary>
+    ''' The _1 suffix keeps this name apart from the object flags above. The two are separate fields
+    ''' at separate offsets, and this one is 4 bytes rather than 2.
+    ''' </summary>
+    <TagField("flags", 1, TagFieldAttribute.FieldType.DWordFlags)> Public flags_1 As Integer
+    <TagField("message index", 1, TagFieldAttribute.FieldType.Short1)> Public message_index As Short
+    <TagField("sort order", 1, TagFieldAttribute.FieldType.Short1)> Public sort_order As Short
+    <TagField("scale", 1, TagFieldAttribute.FieldType.Float1)> Public scale As Single
+    <TagField("hud message value scale", 1, TagFieldAttribute.FieldType.Short1)> Public hud_message_value_scale As Short
+    <TagField("", 2, TagFieldAttribute.FieldType.Padding)> Public padding_5 As Byte()
+    <TagField("", 16, TagFieldAttribute.FieldType.Padding)> Public padding_6 As Byte()
+    ''' <summary>
+    ''' These item inputs are separate from the object's A in to D in fields above. The _1 suffix
+    ''' only avoids a name clash.
+    ''' </summary>
+    <TagField("A in", 1, TagFieldAttribute.FieldType.Enum)> Public A_in_1 As Short
+    <TagField("B in", 1, TagFieldAttribute.FieldType.Enum)> Public B_in_1 As Short
+    <TagField("C in", 1, TagFieldAttribute.FieldType.Enum)> Public C_in_1 As Short
+    <TagField("D in", 1, TagFieldAttribute.FieldType.Enum)> Public D_in_1 As Short
+    <TagField("", 164, TagFieldAttribute.FieldType.Padding)> Public padding_7 As Byte()
+    <TagField("material effects", 16, TagFieldAttribute.FieldType.TagReference)> Public material_effects As New TAG_REFERENCE
+    <TagField("collision sound", 16, TagFieldAttribute.FieldType.TagReference)> Public collision_sound As New TAG_REFERENCE
+    <TagField("", 120, TagFieldAttribute.FieldType.Padding)> Public padding_8 As Byte()
+    ''' <summary>
+    ''' Two floats, so this field is 8 bytes.
+    ''' </summary>
+    <TagField("detonation delay:seconds", 2, TagFieldAttribute.FieldType.Float2)> Public detonation_delay As Single() 'low|high
+    <TagField("detonating effect", 16, TagFieldAttribute.FieldType.TagReference)> Public detonating_effect As New TAG_REFERENCE
+    <TagField("detonation effect", 16, TagFieldAttribute.FieldType.TagReference)> Public detonation_effect As New TAG_REFERENCE
+    <TagField("", 168, TagFieldAttribute.FieldType.Padding)> Public padding_9 As Byte()
+#End Region
+End Class

@@ -1,0 +1,76 @@
+Imports System.IO
+Imports System.Windows.Forms
+
+Module Update
+    Public Function CheckUpdates() As Boolean
+        If My.Computer.Network.IsAvailable = False Then
+            Return False
+        End If
+
+        Try
+            If My.Computer.Network.Ping("www.updates.example") = False Then
+                Return False
+            End If
+        Catch ex As System.Net.NetworkInformation.PingException
+            Return False
+        End Try
+
+        Dim loc As String = "http://www.updates.example/downloads/arsenic/updates/"
+        Dim cversion As New Version(Application.ProductVersion)
+        Dim wClient As New Net.WebClient
+
+        Dim infile As StreamReader
+
+        Try
+            infile = New StreamReader(wClient.OpenRead(loc + "update.txt"))
+        Catch ex As Net.WebException
+            Return False
+        End Try
+
+        Dim sversionText As String = infile.ReadLine()
+        Dim sversion As Version = New Version(sversionText)
+
+        If sversion > cversion Then
+            Dim numItems As Integer = Convert.ToInt32(infile.ReadLine())
+            Dim files(0 To numItems - 1) As String
+            For a = 0 To numItems - 1
+                files(a) = infile.ReadLine
+            Next
+
+            Dim up As New frmUpdate
+            up.Label2.Text = "Version: " + sversionText
+            up.TextBox1.Text = infile.ReadToEnd
+            up.Button1.Focus()
+            Select Case up.ShowDialog()
+                Case DialogResult.OK
+                    If Not Directory.Exists(Application.StartupPath + "\old\") Then Directory.CreateDirectory(Application.StartupPath + "\old\")
+
+                    Dim up2 As New frmProgress
+                    up2.Text = "Updating..."
+                    up2.ProgressIcon = My.Resources.Arsenic48
+                    up2.Maximum = numItems
+                    up2.Show()
+                    For a = 0 To numItems - 1
+                        up2.Status = "Updating " + files(a)
+                        Application.DoEvents()
+                        up2.Progress += 1
+
+                        If File.Exists(Application.StartupPath + "\" + files(a)) Then
+                            If File.Exists(Application.StartupPath + "\old\" + files(a)) Then File.Delete(Application.StartupPath + "\old\" + files(a))
+                            File.Move(Application.StartupPath + "\" + files(a), Application.StartupPath + "\old\" + files(a))
+                        End If
+
+                        wClient.DownloadFile(loc + files(a), Application.StartupPath + "\" + files(a))
+                    Next
+                    up2.Close()
+                    up2.Dispose()
+                    Return True
+                Case Else
+            End Select
+        Else
+            Return False
+        End If
+    End Function
+
+
+End Module

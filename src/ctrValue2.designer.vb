@@ -1,0 +1,69 @@
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
+Partial Class ctrValue2
+    Inherits System.Windows.Forms.UserControl
+
+    'UserControl overrides dispose to clean up the component list.
+    <System.Diagnostics.DebuggerNonUserCode()> _
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        If disposing AndAlso components IsNot Nothing Then
+            components.Dispose()
+        End If
+        MyBase.Dispose(disposing)
+    End Sub
+
+    'Required by the Windows Form Designer
+    Private components As System.ComponentModel.IContainer
+
+    'NOTE: The following procedure is required by the Windows Form Designer
+    'It can be modified using the Windows Form Designer.  
+    'Do not modify it using the code editor.
+    <System.Diagnostics.DebuggerStepThrough()> _
+    Private Sub InitializeComponent()
+        Me.lblName = New System.Windows.Forms.Label()
+        Me.txtValue = New System.Windows.Forms.TextBox()
+        Me.txtValue2 = New System.Windows.Forms.TextBox()
+        Me.SuspendLayout()
+        '
+        'lblName
+        '
+        Me.lblName.AutoSize = True
+        Me.lblName.Location = New System.Drawing.Point(0, 5)
+        Me.lblName.MaximumSize = New System.Drawing.Size(200, 0)
+        Me.lblName.Name = "lblName"
+        Me.lblName.Size = New System.Drawing.Size(60, 13)
+        Me.lblName.TabIndex = 0
+        Me.lblName.Text = "Field Name"
+        Me.lblName.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        '
+        'txtValue
+        '
+        Me.txtValue.Location = New System.Drawing.Point(200, 5)
+        Me.txtValue.Name = "txtValue"
+        Me.txtValue.Size = New System.Drawing.Size(120, 20)
+        Me.txtValue.TabIndex = 1
+        '
+        'txtValue2
+        '
+        Me.txtValue2.Location = New System.Drawing.Point(325, 5)
+        Me.txtValue2.Name = "txtValue2"
+        Me.txtValue2.Size = New System.Drawing.Size(120, 20)
+        Me.txtValue2.TabIndex = 2
+        '
+        'ctrValue2
+        '
+        Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
+        Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
+        Me.Controls.Add(Me.txtValue2)
+        Me.Controls.Add(Me.txtValue)
+        Me.Controls.Add(Me.lblName)
+        Me.Name = "ctrValue2"
+        Me.Size = New System.Drawing.Size(449, 30)
+        Me.ResumeLayout(False)
+        Me.PerformLayout()
+
+    End Sub
+
+    Friend WithEvents lblName As System.Windows.Forms.Label
+    Friend WithEvents txtValue As System.Windows.Forms.TextBox
+    Friend WithEvents txtValue2 As System.Windows.Forms.TextBox
+End Class

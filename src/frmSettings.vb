@@ -1,0 +1,15 @@
+Public Class frmSettings
+
+    Private Sub frmSettings_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+        ' The grid writes each edit straight into this object as it is made.
+        SettingsGrid.SelectedObject = appSettings
+    End Sub
+
+    Private Sub Button2_Click(sender As Object, e As EventArgs) Handles Button2.Click
+
+    End Sub
+
+    Private Sub Button1_Click(sender As Object, e As EventArgs) Handles Button1.Click
+
+    End Sub
+End Class

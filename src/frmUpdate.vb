@@ -1,0 +1,4 @@
+Imports System.Windows.Forms
+
+Public Class frmUpdate
+End Class
