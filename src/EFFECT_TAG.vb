@@ -2,7 +2,7 @@
 ''' The attribute is built from the constants in the Tag Definition region, so the tag's metadata is
 ''' edited there and not here.
 ''' </summary>
-<Tag(Extension, FourCC, ParentFourCC, GrandParentFourCC, Version, HeaderLength)>
+<Tag(EFFECT_TAG.Extension, EFFECT_TAG.FourCC, EFFECT_TAG.ParentFourCC, EFFECT_TAG.GrandParentFourCC, EFFECT_TAG.Version, EFFECT_TAG.HeaderLength)>
 Public Class EFFECT_TAG : Inherits HaloTag
 
 #Region " Tag Definition "

@@ -1,4 +1,4 @@
-<Tag(Extension, FourCC, ParentFourCC, GrandParentFourCC, Version, HeaderLength)>
+<Tag(FLAG_TAG.Extension, FLAG_TAG.FourCC, FLAG_TAG.ParentFourCC, FLAG_TAG.GrandParentFourCC, FLAG_TAG.Version, FLAG_TAG.HeaderLength)>
 Public Class FLAG_TAG : Inherits HaloTag
 
 #Region " Tag Definition "

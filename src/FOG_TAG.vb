@@ -1,4 +1,4 @@
-<Tag(Extension, FourCC, ParentFourCC, GrandParentFourCC, Version, HeaderLength)>
+<Tag(FOG_TAG.Extension, FOG_TAG.FourCC, FOG_TAG.ParentFourCC, FOG_TAG.GrandParentFourCC, FOG_TAG.Version, FOG_TAG.HeaderLength)>
 Public Class FOG_TAG : Inherits HaloTag
 
 #Region " Tag Definition "

@@ -1,4 +1,4 @@
-<Tag(Extension, FourCC, ParentFourCC, GrandParentFourCC, Version, HeaderLength)>
+<Tag(FONT_TAG.Extension, FONT_TAG.FourCC, FONT_TAG.ParentFourCC, FONT_TAG.GrandParentFourCC, FONT_TAG.Version, FONT_TAG.HeaderLength)>
 Public Class FONT_TAG : Inherits HaloTag
 
 #Region " Tag Definition "

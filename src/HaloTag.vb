@@ -129,7 +129,7 @@ Public Class TagFieldAttribute
     ''' For Padding, length is a byte count. For multi-value types it is passed to the reader's
     ''' array methods. Block fields ignore it.
     ''' </summary>
-    Public Sub New(ByVal name As String, ByVal length As Integer, ByVal type As FieldType)
+    Public Sub New(Optional ByVal name As String = "", Optional ByVal length As Integer = 0, Optional ByVal type As FieldType = FieldType.Padding)
         _Length = length
         _OriginalName = name
         _Type = type
