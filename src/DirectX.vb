@@ -346,6 +346,7 @@ Module DirectX
         End Try
 
         CreateShaders()
+        CreateDefaults()
 
         'Set Events
         AddHandler tViewport.Resize, AddressOf Resize

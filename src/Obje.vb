@@ -42,7 +42,7 @@ Public Class Obje : Implements IRenderable
             ' transform. The scaled transform stays set on the device after this call.
             worldMatrix = Matrix.Multiply(Matrix.Scaling(0.01, 0.01, 0.01), worldMatrix)
             xDevice.SetTransform(TransformState.World, worldMatrix)
-            RenderBox(Color.SteelBlue)
+            Scenario.RenderBox(Color.SteelBlue)
         End If
     End Sub
     ''' <summary>

@@ -513,4 +513,12 @@ Public Class ctrReflexive
             RaiseEvent ValueChanged(Me)
         End If
     End Sub
+
+    ''' <summary>
+    ''' A nested block hands back its whole array, which replaces its cell in the selected row.
+    ''' </summary>
+    Sub ReflexiveChanged(ByVal sender As ctrReflexive)
+        ValuesArray.SetValue(sender.ValuesArray, cmbBlockIndex.SelectedIndex, sender.Tag)
+        RaiseEvent ValueChanged(Me)
+    End Sub
 End Class
