@@ -245,7 +245,7 @@ Public Class Bitmap
                     FourCC = "DXT3"
                     PixelFlags = PixelFlags Or DDSEnum.DDPF_FOURCC
                 Case bitmFormat.BITM_FORMAT_DXT4AND5
-                    FourCC = "DXT4"
+                    FourCC = "DXT5"
                     PixelFlags = PixelFlags Or DDSEnum.DDPF_FOURCC
                 Case Else
                     FourCC = vbNullChar & vbNullChar & vbNullChar & vbNullChar
@@ -323,10 +323,10 @@ Public Class Bitmap
                     BBitMask = &H1F
                     RGBAlphaBitMask = &H8000
                 Case bitmFormat.BITM_FORMAT_A4R4G4B4
-                    RBitMask = &HF000
+                    RBitMask = &HF00
                     GBitMask = &HF0
                     BBitMask = &HF
-                    RGBAlphaBitMask = &HF00000
+                    RGBAlphaBitMask = &HF000
                 Case bitmFormat.BITM_FORMAT_X8R8G8B8
                     RBitMask = &HFF0000
                     GBitMask = &HFF00

@@ -382,7 +382,7 @@ Module Scripts
                         If titIndex > -1 Then
                             Dim xop() As Byte = System.Text.Encoding.ASCII.GetBytes(CStr(CType(scnrTag("cutscene titles"), Array).GetValue(titIndex, 1)).Trim(Chr(0)))
                             Dim xap() As Byte = System.Text.Encoding.ASCII.GetBytes(CStr(CType(scnrTag("cutscene titles"), Array).GetValue(titIndex, 1)))
-                            scriptText &= CStr(CType(scnrTag("cutscene titles"), Array).GetValue(titIndex, 1)).Trim(Chr(0)) & ")"
+                            scriptText &= CStr(CType(scnrTag("cutscene titles"), Array).GetValue(titIndex, 1)).Trim(Chr(0))
                         Else : scriptText &= "none"
                         End If
                     Case ScriptValueType.cutscene_recording
