@@ -6,10 +6,13 @@ Public Class frmSettings
     End Sub
 
     Private Sub Button2_Click(sender As Object, e As EventArgs) Handles Button2.Click
-
+        appSettings.Save()
+        LoadFiles()
     End Sub
 
+    ' The grid has already changed appSettings, so Cancel reads back the settings as saved.
     Private Sub Button1_Click(sender As Object, e As EventArgs) Handles Button1.Click
-
+        appSettings = Settings.Load()
+        If appSettings Is Nothing Then appSettings = New Settings
     End Sub
 End Class
