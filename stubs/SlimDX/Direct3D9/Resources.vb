@@ -125,10 +125,11 @@ Namespace Direct3D9
             Description = New SurfaceDescription With {.Width = width, .Height = height, .Format = format}
         End Sub
 
-        ''' <summary>Saves an image of the surface's size; nothing is drawn, so it is blank.</summary>
+        ''' <summary>Saves an image of the surface's size (blank: nothing is drawn), through a managed stream so that
+        ''' Mono maps the path's backslashes.</summary>
         Public Shared Function ToFile(surface As Surface, fileName As String, format As ImageFileFormat) As Result
-            Using image As New System.Drawing.Bitmap(surface.Description.Width, surface.Description.Height)
-                image.Save(fileName, If(format = ImageFileFormat.Png, Imaging.ImageFormat.Png, If(format = ImageFileFormat.Bmp, Imaging.ImageFormat.Bmp, Imaging.ImageFormat.Jpeg)))
+            Using image As New System.Drawing.Bitmap(surface.Description.Width, surface.Description.Height), file As New IO.FileStream(fileName, IO.FileMode.Create)
+                image.Save(file, If(format = ImageFileFormat.Png, Imaging.ImageFormat.Png, If(format = ImageFileFormat.Bmp, Imaging.ImageFormat.Bmp, Imaging.ImageFormat.Jpeg)))
             End Using
             Return Result.Last
         End Function
