@@ -78,6 +78,7 @@ Partial Class frmMain
         'viewport: a direct child of the form, as DirectX.Resize and DirectInput need.
         '
         Me.viewport.AllowDrop = True
+        Me.viewport.BackColor = System.Drawing.Color.SteelBlue
         Me.viewport.Dock = System.Windows.Forms.DockStyle.Fill
         '
         'tmrRender
