@@ -3,11 +3,11 @@
 ''' </summary>
 Public Class frmProgress
 
-    Public Property ProgressIcon As Bitmap
+    Public Property ProgressIcon As System.Drawing.Bitmap
         Get
             Return GradientPanel1.Icon
         End Get
-        Set(value As Bitmap)
+        Set(value As System.Drawing.Bitmap)
             GradientPanel1.Icon = value
             GradientPanel1.Invalidate()
         End Set
