@@ -142,7 +142,7 @@ Public Class frmMain
 #Region "Tools and help"
     Private Sub mnuSettings_Click(sender As Object, e As EventArgs) Handles mnuSettings.Click
         Using dlg As New frmSettings
-            If dlg.ShowDialog(Me) = DialogResult.OK Then LoadFiles()
+            dlg.ShowDialog(Me)
         End Using
     End Sub
 
