@@ -2,10 +2,9 @@
 Public Class TagFileTests
     Private Shared ReadOnly Root As String = IO.Path.Combine(IO.Path.GetTempPath(), "arsenic-tagfiles")
 
-    Shared Sub New()
-        If appSettings Is Nothing Then appSettings = New Settings
-        appSettings.XboxTagFolder = IO.Path.Combine(Root, "xbox")
-        appSettings.CETagFolder = IO.Path.Combine(Root, "ce")
+    ''' <summary>Points the two tag folders at folders of this test's own.</summary>
+    Private Shared Sub UseTestFolders()
+        appSettings = New Settings With {.XboxTagFolder = IO.Path.Combine(Root, "xbox"), .CETagFolder = IO.Path.Combine(Root, "ce")}
         IO.Directory.CreateDirectory(IO.Path.Combine(appSettings.XboxTagFolder, "refs"))
         IO.Directory.CreateDirectory(IO.Path.Combine(appSettings.CETagFolder, "refs"))
     End Sub
@@ -42,6 +41,7 @@ Public Class TagFileTests
 
     <Fact>
     Public Sub EveryTagClassRoundTrips()
+        UseTestFolders()
         Dim first = IO.Path.Combine(Root, "first"), second = IO.Path.Combine(Root, "second")
         For Each fourCC In MagicInterface.tagTypes.Keys
             Filled(fourCC).ToTagFile(first)
@@ -55,6 +55,7 @@ Public Class TagFileTests
     ''' <summary>By name the Xbox folder comes first; a reference is read from the CE folder.</summary>
     <Fact>
     Public Sub ReferenceResolvesFromSecondFile()
+        UseTestFolders()
         Filled("bitm").ToTagFile(IO.Path.Combine(appSettings.CETagFolder, "refs", "meter.bitmap"))
         Dim meter As SHADER_TRANSPARENT_METER_TAG = Filled("smet")
         meter.map.Filename = "refs\meter"
@@ -66,6 +67,70 @@ Public Class TagFileTests
 
     <Fact>
     Public Sub TagInNeitherFolderIsNothing()
+        UseTestFolders()
         Assert.Null(New TagIndex().GetDependencyTag("refs\missing", "bitm"))
     End Sub
+
+    ''' <summary>Job 18: the sample scenario's scripts decompile to their source.</summary>
+    <Fact>
+    Public Sub SampleScriptsDecompile()
+        SampleMap.Open(New TreeView)
+        Dim scnr As Tag = SampleMap.Find("levels\sample\sample", "scnr"), nl = Environment.NewLine
+        Scripts.LoadScripts(scnr)
+        Assert.Equal("(script startup intro " & nl & "(begin " & nl & "(sleep 30) " & nl & "(ai_place enc_alpha/squad_a) " & nl & "(hud_set_help_text msg_welcome)))", Scripts.ParseScript(Scripts.ad(0), scnr))
+        Assert.Equal("(script continuous watch " & nl & "(print ""hello"" player_count))", Scripts.ParseScript(Scripts.ad(1), scnr))
+        Dim titles As Array = scnr.Xpe.FieldByName("cutscene titles").AddBlock(scnr("cutscene titles"), -1)
+        titles.SetValue("title_one", 0, 1) : scnr("cutscene titles") = titles
+        Dim data As Byte() = scnr("script syntax data").Data
+        data(141) = 14 : data(155) = 0 ' node 4: the short 30 becomes cutscene title 0
+        Scripts.LoadScripts(scnr)
+        Assert.Contains(nl & "(sleep title_one) " & nl, Scripts.ParseScript(Scripts.ad(0), scnr))
+    End Sub
+
+    ''' <summary>Little-endian syntax data (every field reversed but the bytes at 36-39) swaps to the big-endian form.</summary>
+    <Fact>
+    Public Sub SwapScriptsMakesBigEndian()
+        SampleMap.Open(New TreeView)
+        Dim scnr As Tag = SampleMap.Find("levels\sample\sample", "scnr")
+        Dim big As Byte() = scnr("script syntax data").Data, little As Byte() = big.Clone, p = 32
+        Dim widths As New List(Of Integer) From {2, 2, 1, 1, 1, 1, 4, 2, 2, 2, 2, 4}
+        For i = 1 To (big.Length - 56) \ 20 : widths.AddRange({2, 2, 2, 2, 4, 4, 4}) : Next
+        For Each n In widths : Array.Reverse(little, p, n) : p += n : Next
+        scnr("script syntax data").Data = little
+        Scripts.SwapScripts(scnr)
+        Assert.Equal(big, scnr("script syntax data").Data)
+    End Sub
+
+    ''' <summary>Job 19: the swizzled entry of the sample bitmap gives a texture of, and unswizzles in place to, the plain gradient.</summary>
+    <Fact>
+    Public Sub SwizzledBitmapUnswizzles()
+        SampleMap.Open(New TreeView)
+        Dim bitm As Tag = SampleMap.Find("bitmaps\sample\ground", "bitm")
+        Dim plain = Enumerable.Range(0, 256).SelectMany(Function(i) BitConverter.GetBytes(&HFF000000UI Or CUInt(i Mod 16) << 20 Or CUInt(i \ 16) << 12))
+        Assert.Equal(plain, Dds(New Arsenic.Bitmap(bitm).Texture(1)).Skip(128))
+        Arsenic.Bitmap.Deswizzle(bitm)
+        Assert.Equal(plain, CType(bitm("processed pixel data"), Byte()).Skip(1024))
+        Assert.Equal(1S, bitm("bitmaps")(1, 6))
+    End Sub
+
+    ''' <summary>A P8 entry is expanded through the NormalMaps palette; a cube entry gathers six faces.</summary>
+    <Fact>
+    Public Sub PalettedAndCubeBitmapsMakeTextures()
+        SampleMap.Open(New TreeView)
+        Dim bitm As Tag = SampleMap.Find("bitmaps\sample\ground", "bitm"), rows As Array = bitm("bitmaps")
+        rows.SetValue(17S, 1, 5) : rows.SetValue(1S, 1, 6) ' entry 1: P8, not swizzled
+        Array.Copy(Enumerable.Range(0, 256).Select(Function(i) CByte(i)).ToArray(), 0, bitm("processed pixel data"), 1024, 256)
+        Assert.Equal(NormalMaps, Dds(New Arsenic.Bitmap(bitm).Texture(1)).Skip(128).Take(1024))
+        rows.SetValue(2S, 0, 4) : rows.SetValue(6144, 1, 10) ' entry 0: a cube map of six 1024-byte faces
+        Dim faces = Enumerable.Range(0, 6144).Select(Function(i) CByte(i \ 1024))
+        bitm("processed pixel data") = faces.Concat(New Byte(1023) {}).ToArray()
+        Dim cube As Byte() = Dds(New Arsenic.Bitmap(bitm).Cube(0))
+        Assert.Equal(&HFE00, BitConverter.ToInt32(cube, 112))
+        Assert.Equal(faces, cube.Skip(128))
+    End Sub
+
+    ''' <summary>The DDS file a texture was made from.</summary>
+    Private Shared Function Dds(texture As SlimDX.Direct3D9.BaseTexture) As Byte()
+        Return GetType(SlimDX.Direct3D9.BaseTexture).GetField("Data", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(texture)
+    End Function
 End Class
