@@ -129,6 +129,17 @@ Public Class TagFileTests
         Assert.Equal(faces, cube.Skip(128))
     End Sub
 
+    ''' <summary>The DDS header names DXT4/5 data DXT5 and gives A4R4G4B4 its A, R, G, B nibbles.</summary>
+    <Fact>
+    Public Sub DdsHeaderFormats()
+        Dim rows(1, 10) As Object
+        For r = 0 To 1 : rows(r, 1) = 16S : rows(r, 2) = 16S : rows(r, 3) = 1S : rows(r, 4) = 0S : rows(r, 10) = 0 : Next
+        rows(0, 5) = 16S : rows(1, 5) = 9S
+        Assert.Equal("DXT5", New Arsenic.Bitmap.DDS_HEADER_STRUCTURE(rows, 0).FourCC)
+        Dim h As New Arsenic.Bitmap.DDS_HEADER_STRUCTURE(rows, 1)
+        Assert.Equal({&HF000, &HF00, &HF0, &HF}, {h.RGBAlphaBitMask, h.RBitMask, h.GBitMask, h.BBitMask})
+    End Sub
+
     ''' <summary>The DDS file a texture was made from.</summary>
     Private Shared Function Dds(texture As SlimDX.Direct3D9.BaseTexture) As Byte()
         Return GetType(SlimDX.Direct3D9.BaseTexture).GetField("Data", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(texture)
