@@ -1,8 +1,8 @@
 ' Stand-in for the Magic.Core library: reads a map file into a library of tags, and imports tag files.
 '
 ' Map file, little-endian; a pointer less the index magic is a file offset:
-'   header (64 bytes): "head", Int32 version 1, file length, index offset, index magic, tag count, 8 zero
-'     bytes, the map's name (32 bytes), "foot".
+'   header (64 bytes): "head", Int32 version 1, file length, index offset, index magic, tag count, the
+'     map's name (32 bytes), 4 zero bytes, "foot".
 '   tag index at the index offset, 24 bytes a tag: class, parent class, grandparent class, tag ID, name
 '     pointer (0: unnamed; the hash list names it by the MD5 of its top-level meta bytes), meta pointer.
 '   meta: the class's fields back to back at their sizes (see Xpe.Field.Size). A block is (count, pointer

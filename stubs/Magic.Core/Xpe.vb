@@ -1,6 +1,7 @@
 ' Stand-in for the Magic.Core library: the tag class definitions (Cxpe, Xpe, Xpe.Field), read from the
 ' program's `halo` text resource, whose own header lines describe its form.
 Imports System.IO
+<Assembly: Runtime.CompilerServices.InternalsVisibleTo("SampleData")>
 
 Namespace Global.Magic.Core
 
