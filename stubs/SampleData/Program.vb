@@ -6,10 +6,10 @@ Imports System.Reflection
 Imports Arsenic
 Imports Magic.Core
 
-Module Program
+Public Module Program
     Private defs As Cxpe
 
-    Function Main(args As String()) As Integer
+    Public Function Main(args As String()) As Integer
         Dim folder As String = Path.GetFullPath(args(0))
         Directory.CreateDirectory(folder)
         defs = New Cxpe(New MemoryStream(CType(New Resources.ResourceManager("Arsenic.Resources", GetType(HaloTag).Assembly).GetObject("halo"), Byte())))
