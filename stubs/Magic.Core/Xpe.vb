@@ -176,7 +176,7 @@ Namespace Global.Magic.Core
             ''' <summary>Reads the field lines at one indentation depth, with their nested block columns.</summary>
             Friend Shared Function Parse(lines As List(Of String), ByRef i As Integer, depth As Integer) As Field()
                 Dim fields As New List(Of Field)
-                Do While i < lines.Count AndAlso Depth0(lines(i)) = depth
+                Do While i < lines.Count AndAlso Indent(lines(i)) = depth
                     Dim line As String = lines(i)
                     i += 1
                     fields.Add(New Field(line, Parse(lines, i, depth + 1)))
@@ -184,7 +184,7 @@ Namespace Global.Magic.Core
                 Return fields.ToArray()
             End Function
 
-            Private Shared Function Depth0(line As String) As Integer
+            Private Shared Function Indent(line As String) As Integer
                 Return If(line.StartsWith("class "), 0, line.Length - line.TrimStart(" "c).Length)
             End Function
 

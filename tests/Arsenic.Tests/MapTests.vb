@@ -24,7 +24,7 @@ Public Module SampleMap
         End Try
     End Sub
 
-    Public Function Find(name As String, fourCC As String) As Tag
+    Public Function MapTag(name As String, fourCC As String) As Tag
         Return magicMap.Library(magicMap.Library.IndexByName(name, fourCC))
     End Function
 End Module
@@ -62,14 +62,14 @@ Public Class MapTests
     <Fact>
     Public Sub BlocksReferencesAndDataAreReadThroughPointers()
         SampleMap.Open(New TreeView)
-        Dim scnr As Tag = Find("levels\sample\sample", "scnr")
+        Dim scnr As Tag = MapTag("levels\sample\sample", "scnr")
         Dim bsps As Array = scnr("structure bsps")
         Assert.Equal(2, bsps.GetLength(0))
         Dim bsp As Tag = magicMap.Library(bsps.GetValue(1, 4))
         Assert.Equal("levels\sample\sample_b", bsp.Name)
         Assert.Equal(-6.0F, bsp("world bounds z")(0))
         Assert.Equal(New Single() {0.5F, 0.6F, 0.7F}, magicMap.Library(scnr("skies")(0, 0))("outdoor fog color"))
-        Dim bitm As Tag = Find("bitmaps\sample\ground", "bitm")
+        Dim bitm As Tag = MapTag("bitmaps\sample\ground", "bitm")
         Assert.Equal(2048, bitm("processed pixel data").Length)
         Assert.Equal(1024, bitm("bitmaps")(1, 10))
         Assert.Equal(376, scnr("script syntax data").Data.Length)
@@ -94,7 +94,7 @@ Public Class MapTests
     <Fact>
     Public Sub AddBlockAndDeleteBlock()
         SampleMap.Open(New TreeView)
-        Dim scnr As Tag = Find("levels\sample\sample", "scnr")
+        Dim scnr As Tag = MapTag("levels\sample\sample", "scnr")
         Dim field As Xpe.Field = scnr.Xpe.FieldByName("netgame flags")
         Dim rows As Array = scnr("netgame flags")
         Dim added As Array = field.AddBlock(field.AddBlock(rows, -1), 2)
@@ -111,7 +111,7 @@ Public Class MapTests
     <Fact>
     Public Sub UnknownNamesAndTypedValues()
         SampleMap.Open(New TreeView)
-        Dim scnr As Tag = Find("levels\sample\sample", "scnr")
+        Dim scnr As Tag = MapTag("levels\sample\sample", "scnr")
         Assert.Null(scnr(CStr(Nothing)))
         Assert.Null(scnr("biped"))
         scnr("biped") = 1
