@@ -130,10 +130,10 @@ Public Class MapWriter
                 Case "f", "i", "s"
                     _w.Position = here
                     If f.Count = 0 Then _w.Write(If(f.Kind = "f", CSng(v), If(f.Kind = "i", CInt(v), CObj(CShort(v))))) Else _w.WriteArray(v)
-                Case "b"
-                    _w.Position = here : _w.Write(CByte(v))
                 Case "p"
                     _w.Position = here : _w.Write(CType(v, Byte()))
+                Case "b"
+                    _w.Position = here : _w.Write(CByte(v))
                 Case "str"
                     _w.Position = here : _w.Write(CStr(v).PadRight(32, ChrW(0)).Substring(0, 32))
             End Select
