@@ -17,7 +17,8 @@ Public Module Globals
     ''' </summary>
     Public Sub LoadFiles()
         If IO.Directory.Exists(appSettings.XboxTagFolder) Then
-            files = My.Computer.FileSystem.GetFiles(appSettings.XboxTagFolder, FileIO.SearchOption.SearchAllSubDirectories, "*.*")
+            ' Listed with the "\" separator that the program's paths use.
+            files = New ObjectModel.ReadOnlyCollection(Of String)(My.Computer.FileSystem.GetFiles(appSettings.XboxTagFolder, FileIO.SearchOption.SearchAllSubDirectories, "*.*").Select(Function(f) f.Replace(IO.Path.DirectorySeparatorChar, "\"c)).ToList())
         Else
             files = New ObjectModel.ReadOnlyCollection(Of String)(New List(Of String))
         End If

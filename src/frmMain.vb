@@ -83,7 +83,7 @@ Public Class frmMain
             End If
         Next
         Dim t As Tag = magicMap.Library(index)
-        Dim newDoc As New TD.SandDock.TabbedDocument(tabManager, New ctrTag(t, t.Xpe), Path.GetFileName(t.Name) & "." & t.Xpe.Extension)
+        Dim newDoc As New TD.SandDock.TabbedDocument(tabManager, New ctrTag(t, t.Xpe), t.Name.Substring(t.Name.LastIndexOf("\") + 1) & "." & t.Xpe.Extension)
         newDoc.Open()
         newDoc.Tag = index
     End Sub
