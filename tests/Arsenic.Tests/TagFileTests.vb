@@ -75,7 +75,7 @@ Public Class TagFileTests
     <Fact>
     Public Sub SampleScriptsDecompile()
         SampleMap.Open(New TreeView)
-        Dim scnr As Tag = SampleMap.Find("levels\sample\sample", "scnr"), nl = Environment.NewLine
+        Dim scnr As Tag = SampleMap.MapTag("levels\sample\sample", "scnr"), nl = Environment.NewLine
         Scripts.LoadScripts(scnr)
         Assert.Equal("(script startup intro " & nl & "(begin " & nl & "(sleep 30) " & nl & "(ai_place enc_alpha/squad_a) " & nl & "(hud_set_help_text msg_welcome)))", Scripts.ParseScript(Scripts.ad(0), scnr))
         Assert.Equal("(script continuous watch " & nl & "(print ""hello"" player_count))", Scripts.ParseScript(Scripts.ad(1), scnr))
@@ -91,7 +91,7 @@ Public Class TagFileTests
     <Fact>
     Public Sub SwapScriptsMakesBigEndian()
         SampleMap.Open(New TreeView)
-        Dim scnr As Tag = SampleMap.Find("levels\sample\sample", "scnr")
+        Dim scnr As Tag = SampleMap.MapTag("levels\sample\sample", "scnr")
         Dim big As Byte() = scnr("script syntax data").Data, little As Byte() = big.Clone, p = 32
         Dim widths As New List(Of Integer) From {2, 2, 1, 1, 1, 1, 4, 2, 2, 2, 2, 4}
         For i = 1 To (big.Length - 56) \ 20 : widths.AddRange({2, 2, 2, 2, 4, 4, 4}) : Next
@@ -105,7 +105,7 @@ Public Class TagFileTests
     <Fact>
     Public Sub SwizzledBitmapUnswizzles()
         SampleMap.Open(New TreeView)
-        Dim bitm As Tag = SampleMap.Find("bitmaps\sample\ground", "bitm")
+        Dim bitm As Tag = SampleMap.MapTag("bitmaps\sample\ground", "bitm")
         Dim plain = Enumerable.Range(0, 256).SelectMany(Function(i) BitConverter.GetBytes(&HFF000000UI Or CUInt(i Mod 16) << 20 Or CUInt(i \ 16) << 12))
         Assert.Equal(plain, Dds(New Arsenic.Bitmap(bitm).Texture(1)).Skip(128))
         Arsenic.Bitmap.Deswizzle(bitm)
@@ -117,7 +117,7 @@ Public Class TagFileTests
     <Fact>
     Public Sub PalettedAndCubeBitmapsMakeTextures()
         SampleMap.Open(New TreeView)
-        Dim bitm As Tag = SampleMap.Find("bitmaps\sample\ground", "bitm"), rows As Array = bitm("bitmaps")
+        Dim bitm As Tag = SampleMap.MapTag("bitmaps\sample\ground", "bitm"), rows As Array = bitm("bitmaps")
         rows.SetValue(17S, 1, 5) : rows.SetValue(1S, 1, 6) ' entry 1: P8, not swizzled
         Array.Copy(Enumerable.Range(0, 256).Select(Function(i) CByte(i)).ToArray(), 0, bitm("processed pixel data"), 1024, 256)
         Assert.Equal(NormalMaps, Dds(New Arsenic.Bitmap(bitm).Texture(1)).Skip(128).Take(1024))
