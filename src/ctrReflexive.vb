@@ -321,9 +321,9 @@ Public Class ctrReflexive
                             .UserDidIt = False
                             ' References are stored as an index into the map library, and a
                             ' negative index means no tag. The Xbox tag folder prefix is removed
-                            ' for display.
+                            ' and the extension added for display, as Open reads it.
                             If ValuesArray.GetValue(cmbBlockIndex.SelectedIndex, x) > -1 Then
-                                .txtTag.Text = (magicMap.Library(ValuesArray.GetValue(cmbBlockIndex.SelectedIndex, x)).Name.Replace((appSettings.XboxTagFolder & "\"), ""))
+                                .txtTag.Text = (magicMap.Library(ValuesArray.GetValue(cmbBlockIndex.SelectedIndex, x)).Name.Replace((appSettings.XboxTagFolder & "\"), "")) & "." & magicMap.Library(ValuesArray.GetValue(cmbBlockIndex.SelectedIndex, x)).Xpe.Extension
                             Else
                                 .txtTag.Text = "<none>"
                             End If
@@ -434,6 +434,7 @@ Public Class ctrReflexive
             If idx = String.Empty Then idx = y
             cmbBlockIndex.Items.Add(idx)
         Next
+        cmbBlockIndex.SelectedIndex = ValuesArray.GetLength(0) - 1
 
         RaiseEvent ValueChanged(Me)
     End Sub
@@ -460,6 +461,7 @@ Public Class ctrReflexive
             If idx = String.Empty Then idx = y
             cmbBlockIndex.Items.Add(idx)
         Next
+        cmbBlockIndex.SelectedIndex = ValuesArray.GetLength(0) - 1
 
         RaiseEvent ValueChanged(Me)
     End Sub
@@ -509,6 +511,7 @@ Public Class ctrReflexive
                 If idx = String.Empty Then idx = y
                 cmbBlockIndex.Items.Add(idx)
             Next
+            cmbBlockIndex.SelectedIndex = ValuesArray.GetLength(0) - 1
 
             RaiseEvent ValueChanged(Me)
         End If

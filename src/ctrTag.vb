@@ -219,9 +219,9 @@ Public Class ctrTag
                             .UserDidIt = False
                             ' A negative index means no reference and shows an empty box.
                             ' Otherwise the library entry's name is shown without the Xbox tag
-                            ' folder prefix.
+                            ' folder prefix and with its extension, as Open reads it.
                             If nTag(f) > -1 Then
-                                .txtTag.Text = magicMap.Library(nTag(f)).Name.Replace(appSettings.XboxTagFolder + "\", "")
+                                .txtTag.Text = magicMap.Library(nTag(f)).Name.Replace(appSettings.XboxTagFolder + "\", "") + "." + magicMap.Library(nTag(f)).Xpe.Extension
                             Else
                                 .txtTag.Text = ""
                             End If
