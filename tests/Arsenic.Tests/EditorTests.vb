@@ -90,4 +90,70 @@ Public Class EditorTests
         flags.btnCollapse.PerformClick()
         Assert.InRange(flags.Height, height, height + 8)
     End Sub
+
+    ''' <summary>Job 5: a tag picked in frmTag (OK only on a tag, not a folder) is stored as its library index and opens in its own tab, once; so does a reference read from the tag.</summary>
+    <Fact>
+    Public Sub PickedReferenceIsStoredAndOpensInItsTab()
+        Dim rock As Tag = SampleMap.Find("scenery\rock\rock", "scen")
+        Dim field As Integer = rock.Xpe.IndexByName("modifier shader")
+        Dim editor As ctrTag = Open("scenery\rock\rock", "scen")
+        Dim reference As ctrReference = Row(Of ctrReference)(editor, field)
+        Dim answered As Boolean = False
+        Dim clock As New Timer With {.Interval = 50}
+        AddHandler clock.Tick, Sub()
+                                   Dim picker As frmTag = Application.OpenForms.OfType(Of frmTag)().FirstOrDefault()
+                                   If picker Is Nothing Then Exit Sub
+                                   clock.Stop()
+                                   Dim shaders As TreeNode = picker.trvTags.Nodes.Cast(Of TreeNode)().First(Function(n) n.Text = "shaders")
+                                   picker.trvTags.SelectedNode = shaders
+                                   Assert.False(picker.Button1.Enabled)
+                                   picker.trvTags.SelectedNode = shaders.Nodes(0).Nodes.Cast(Of TreeNode)().First(Function(n) n.Text = "moss.shader_environment")
+                                   answered = True
+                                   picker.Button1.PerformClick()
+                               End Sub
+        clock.Start()
+        reference.txtBrowse.PerformClick()
+        Assert.True(answered)
+        Dim moss As Integer = magicMap.Library.IndexByName("shaders\sample\moss", "senv")
+        Assert.NotEqual(-1, moss)
+        Assert.Equal(moss, rock(field))
+        For i As Integer = 1 To 2
+            Open("scenery\rock\rock", "scen")
+            reference.txtOpen.PerformClick()
+        Next
+        Assert.Equal(2, form.tabManager.Documents.Length)
+        Assert.Equal(moss, form.tabManager.SelectedTab.Tag)
+        Assert.Equal("moss.shader_environment", form.tabManager.SelectedTab.Text)
+        Open("scenery\rock\rock", "scen")
+        Row(Of ctrReference)(editor, rock.Xpe.IndexByName("model")).txtOpen.PerformClick() ' its text comes from the tag
+        Assert.Equal("box.gbxmodel", form.tabManager.SelectedTab.Text)
+    End Sub
+
+    ''' <summary>An enum stores the index of the chosen name; flag item i toggles bit 2^i.</summary>
+    <Fact>
+    Public Sub EnumStoresTheIndexAndFlagsTheBit()
+        Dim tag As Tag = SampleMap.Find("shaders\sample\ground", "senv")
+        Dim editor As ctrTag = Open("shaders\sample\ground", "senv")
+        Dim type As ctrEnum = Row(Of ctrEnum)(editor, tag.Xpe.IndexByName("type"))
+        type.EnumValue.SelectedItem = "blended specular"
+        Assert.Equal(2, CInt(tag(type.Tag)))
+        Dim flags As ctrFlags = editor.Controls.OfType(Of ctrFlags)().First()
+        Dim before As Integer = tag(flags.Tag)
+        flags.cList.SetItemChecked(2, Not flags.cList.GetItemChecked(2))
+        Assert.Equal(before Xor 4, CInt(tag(flags.Tag)))
+    End Sub
+
+    ''' <summary>Block strings are UTF-16 in a unicode string list and ASCII in a string list, shown without and stored with a closing NUL.</summary>
+    <Fact>
+    Public Sub StringsAreUnicodeInUstrAndAsciiInStrList()
+        For Each list In {({"ui\sample_text", "ustr", "Hello"}), ({"ui\sample_strings", "str#", "alpha"})}
+            Dim tag As Tag = SampleMap.Find(list(0), list(1))
+            Dim block As ctrReflexive = Row(Of ctrReflexive)(Open(list(0), list(1)), 0)
+            Dim box As TextBox = Row(Of ctrValue1)(block.pnlControls, 0).txtValue
+            Assert.Equal(list(2), box.Text)
+            Type(box, "Hi")
+            Dim encoding As System.Text.Encoding = If(list(1) = "ustr", System.Text.Encoding.Unicode, System.Text.Encoding.ASCII)
+            Assert.Equal(encoding.GetBytes("Hi" & ChrW(0)), tag("string references")(0, 0))
+        Next
+    End Sub
 End Class
