@@ -1,6 +1,7 @@
-Imports TD.SandDock
-
-''' <summary>Jobs 3, 4, 5 and 12: tags opened from the sample map in tabs of the main form, edited through their rows.</summary>
+''' <summary>
+''' Jobs 3, 4, 5 and 12: tags opened from the sample map in tabs of the main form, edited through their rows.
+''' Text is typed by setting a row's box, which reports it as the user's (UserDidIt is set once the row is filled).
+''' </summary>
 Public Class EditorTests
     Implements IDisposable
 
@@ -28,11 +29,6 @@ Public Class EditorTests
         Return parent.Controls.OfType(Of T)().First(Function(c) CInt(c.Tag) = index)
     End Function
 
-    ''' <summary>Types text into a box as a user does: the row reports it only while UserDidIt is set.</summary>
-    Private Shared Sub Type(box As TextBox, text As String)
-        box.Text = text
-    End Sub
-
     ''' <summary>Job 3 (and 12): number and vector edits reach the tag, raise TagHasChanged, and are still shown when the tab is opened again.</summary>
     <Fact>
     Public Sub FieldEditReachesTheTagAndItsListeners()
@@ -41,9 +37,9 @@ Public Class EditorTests
         AddHandler tag.TagHasChanged, Sub(t) changes += 1
         Dim editor As ctrTag = Open("shaders\sample\ground", "senv")
         Dim scale As Integer = tag.Xpe.IndexByName("bump map scale")
-        Type(Row(Of ctrValue1)(editor, scale).txtValue, "2.5")
+        Row(Of ctrValue1)(editor, scale).txtValue.Text = "2.5"
         Dim colour As Integer = tag.Xpe.IndexByName("perpendicular color")
-        Type(Row(Of ctrValue3)(editor, colour).txtValue2, "0.25")
+        Row(Of ctrValue3)(editor, colour).txtValue2.Text = "0.25"
         Assert.Equal(2.5F, tag(scale))
         Assert.Equal(0.25F, tag(colour)(1))
         Assert.Equal(2, changes)
@@ -64,12 +60,12 @@ Public Class EditorTests
         flags.btnCopy.PerformClick()
         flags.btnAddChunk.PerformClick()
         Assert.Equal(6, scnr("netgame flags").GetLength(0))
-        Type(Row(Of ctrValue1)(flags.pnlControls, team).txtValue, "3")
+        Row(Of ctrValue1)(flags.pnlControls, team).txtValue.Text = "3"
         Assert.Equal(3, CInt(scnr("netgame flags")(5, team)))
         flags.btnPaste.PerformClick()
         Assert.Equal(7, scnr("netgame flags").GetLength(0))
         Assert.Equal(New Single() {9, 0, 0}, scnr("netgame flags")(6, 0))
-        Type(Row(Of ctrValue3)(flags.pnlControls, 0).txtValue, "4")
+        Row(Of ctrValue3)(flags.pnlControls, 0).txtValue.Text = "4"
         Assert.Equal(New Single() {9, 0, 0}, scnr("netgame flags")(1, 0))
         flags.cmbBlockIndex.SelectedIndex = 0
         flags.btnDeleteChunk.PerformClick()
@@ -81,7 +77,7 @@ Public Class EditorTests
         Dim nested As ctrReflexive = Row(Of ctrReflexive)(Row(Of ctrReflexive)(Row(Of ctrReflexive)(editor, scnr.Xpe.IndexByName("encounters")).pnlControls, squads).pnlControls, moves)
         nested.btnAddChunk.PerformClick()
         Assert.Equal(3, scnr("encounters")(0, squads)(0, moves).GetLength(0))
-        Type(Row(Of ctrValue1)(nested.pnlControls, 1).txtValue, "45")
+        Row(Of ctrValue1)(nested.pnlControls, 1).txtValue.Text = "45"
         Assert.Equal(45, CSng(scnr("encounters")(0, squads)(0, moves)(2, 1)))
 
         Dim height As Integer = flags.Height
@@ -151,7 +147,7 @@ Public Class EditorTests
             Dim block As ctrReflexive = Row(Of ctrReflexive)(Open(list(0), list(1)), 0)
             Dim box As TextBox = Row(Of ctrValue1)(block.pnlControls, 0).txtValue
             Assert.Equal(list(2), box.Text)
-            Type(box, "Hi")
+            box.Text = "Hi"
             Dim encoding As System.Text.Encoding = If(list(1) = "ustr", System.Text.Encoding.Unicode, System.Text.Encoding.ASCII)
             Assert.Equal(encoding.GetBytes("Hi" & ChrW(0)), tag("string references")(0, 0))
         Next
