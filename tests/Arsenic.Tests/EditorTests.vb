@@ -125,6 +125,19 @@ Public Class EditorTests
         Assert.Equal("box.gbxmodel", form.tabManager.SelectedTab.Text)
     End Sub
 
+    ''' <summary>Job 12: a model chosen in the tree becomes the previewed model, which the next frame draws; other tags leave it.</summary>
+    <Fact>
+    Public Sub ModelChosenInTheTreeIsPreviewed()
+        Dim folder As TreeNode = form.trvTags.Nodes.Cast(Of TreeNode)().First(Function(n) n.Text = "objects").Nodes.Cast(Of TreeNode)().First(Function(n) n.Text = "box")
+        form.trvTags.SelectedNode = folder.Nodes(0)
+        Assert.Same(Managers.ReturnModel(magicMap.Library.IndexByName("objects\box\box", "mod2")), SelectedModel)
+        Dim model As Model = SelectedModel
+        form.trvTags.SelectedNode = folder
+        form.trvTags.SelectedNode = form.trvTags.Nodes.Cast(Of TreeNode)().First(Function(n) n.Text = "shaders").Nodes(0).Nodes(0)
+        Assert.Same(model, SelectedModel)
+        DirectX.Render()
+    End Sub
+
     ''' <summary>An enum stores the index of the chosen name; flag item i toggles bit 2^i.</summary>
     <Fact>
     Public Sub EnumStoresTheIndexAndFlagsTheBit()
