@@ -29,7 +29,7 @@ Public Class EditorTests
         Return parent.Controls.OfType(Of T)().First(Function(c) CInt(c.Tag) = index)
     End Function
 
-    ''' <summary>Job 3 (and 12): number and vector edits reach the tag, raise TagHasChanged, and are still shown when the tab is opened again.</summary>
+    ''' <summary>Job 3: number and vector edits reach the tag, raise TagHasChanged, and are still shown when the tab is opened again.</summary>
     <Fact>
     Public Sub FieldEditReachesTheTagAndItsListeners()
         Dim tag As Tag = SampleMap.Find("shaders\sample\ground", "senv")
