@@ -1,5 +1,5 @@
 ''' <summary>
-''' Jobs 3, 4, 5 and 12: tags opened from the sample map in tabs of the main form, edited through their rows.
+''' Jobs 3, 4, 5 and 12 on the sample map through the main form: tags opened in tabs and edited through their rows, a model previewed from the tree.
 ''' Text is typed by setting a row's box, which reports it as the user's (UserDidIt is set once the row is filled).
 ''' </summary>
 Public Class EditorTests
