@@ -32,7 +32,7 @@ Public Class EditorTests
     ''' <summary>Job 3: number and vector edits reach the tag, raise TagHasChanged, and are still shown when the tab is opened again.</summary>
     <Fact>
     Public Sub FieldEditReachesTheTagAndItsListeners()
-        Dim tag As Tag = SampleMap.Find("shaders\sample\ground", "senv")
+        Dim tag As Tag = SampleMap.MapTag("shaders\sample\ground", "senv")
         Dim changes As Integer = 0
         AddHandler tag.TagHasChanged, Sub(t) changes += 1
         Dim editor As ctrTag = Open("shaders\sample\ground", "senv")
@@ -52,7 +52,7 @@ Public Class EditorTests
     ''' <summary>Job 4: rows added, edited, copied, pasted and deleted change the tag's block, nested blocks too; a block collapses.</summary>
     <Fact>
     Public Sub BlockRowsChangeTheTagsArray()
-        Dim scnr As Tag = SampleMap.Find("levels\sample\sample", "scnr")
+        Dim scnr As Tag = SampleMap.MapTag("levels\sample\sample", "scnr")
         Dim editor As ctrTag = Open("levels\sample\sample", "scnr")
         Dim flags As ctrReflexive = Row(Of ctrReflexive)(editor, scnr.Xpe.IndexByName("netgame flags"))
         Dim team As Integer = scnr.Xpe.FieldByName("netgame flags")("team index")
@@ -90,7 +90,7 @@ Public Class EditorTests
     ''' <summary>Job 5: a tag picked in frmTag (OK only on a tag, not a folder) is stored as its library index and opens in its own tab, once; so does a reference read from the tag.</summary>
     <Fact>
     Public Sub PickedReferenceIsStoredAndOpensInItsTab()
-        Dim rock As Tag = SampleMap.Find("scenery\rock\rock", "scen")
+        Dim rock As Tag = SampleMap.MapTag("scenery\rock\rock", "scen")
         Dim field As Integer = rock.Xpe.IndexByName("modifier shader")
         Dim editor As ctrTag = Open("scenery\rock\rock", "scen")
         Dim reference As ctrReference = Row(Of ctrReference)(editor, field)
@@ -141,7 +141,7 @@ Public Class EditorTests
     ''' <summary>An enum stores the index of the chosen name; flag item i toggles bit 2^i.</summary>
     <Fact>
     Public Sub EnumStoresTheIndexAndFlagsTheBit()
-        Dim tag As Tag = SampleMap.Find("shaders\sample\ground", "senv")
+        Dim tag As Tag = SampleMap.MapTag("shaders\sample\ground", "senv")
         Dim editor As ctrTag = Open("shaders\sample\ground", "senv")
         Dim type As ctrEnum = Row(Of ctrEnum)(editor, tag.Xpe.IndexByName("type"))
         type.EnumValue.SelectedItem = "blended specular"
@@ -156,7 +156,7 @@ Public Class EditorTests
     <Fact>
     Public Sub StringsAreUnicodeInUstrAndAsciiInStrList()
         For Each list In {({"ui\sample_text", "ustr", "Hello"}), ({"ui\sample_strings", "str#", "alpha"})}
-            Dim tag As Tag = SampleMap.Find(list(0), list(1))
+            Dim tag As Tag = SampleMap.MapTag(list(0), list(1))
             Dim block As ctrReflexive = Row(Of ctrReflexive)(Open(list(0), list(1)), 0)
             Dim box As TextBox = Row(Of ctrValue1)(block.pnlControls, 0).txtValue
             Assert.Equal(list(2), box.Text)
