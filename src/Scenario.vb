@@ -640,6 +640,7 @@ Public Class Scenario
 	Sub SelectBSP(ByVal Index As Integer)
 		Me.SelectedBSPIndex = Index
 		DirectX.Camera.Position = Me.BSPS(Index).vCenter
+		DirectX.Camera.Update = True
 	End Sub
 
 	''' <summary>
@@ -705,7 +706,7 @@ Public Class Scenario
 			' Any other first name leaves Extension Nothing, which disables Change Object in the
 			' context menu. This includes encounters, player starting locations, netgame flags and
 			' equipment.
-			Select Case SelectedScenario.SelectedObject.blockName(0)
+			Select Case Me.SelectedObject.blockName(0)
 				Case "scenery"
 					Me.SelectedObject.Extension = "scenery"
 				Case "bipeds"
@@ -721,7 +722,7 @@ Public Class Scenario
 				Case "controls"
 					Me.SelectedObject.Extension = "device_control"
 				Case "light fixtures"
-					Me.SelectedObject.Extension = "light_fixture"
+					Me.SelectedObject.Extension = "device_light_fixture"
 				Case "sound scenery"
 					Me.SelectedObject.Extension = "sound_scenery"
 				Case Else
@@ -975,7 +976,7 @@ Public Class Scenario
 						Dim actorPosition As New Vector3(currentBlock.GetValue(fieldindex, position)(0), currentBlock.GetValue(fieldindex, position)(1), currentBlock.GetValue(fieldindex, position)(2))
 						Dim actorRotation As New Vector3(currentBlock.GetValue(fieldindex, facing)(0), currentBlock.GetValue(fieldindex, facing)(1), currentBlock.GetValue(fieldindex, facing)(2))
 
-						Dim actorMatrix As Matrix = Matrix.RotationYawPitchRoll(actorRotation.Y, actorRotation.Z, actorRotation.X) * Matrix.Translation(actorPosition)
+						Dim actorMatrix As Matrix = Matrix.RotationYawPitchRoll(-actorRotation.Y, actorRotation.Z, actorRotation.X) * Matrix.Translation(actorPosition)
 
 						If ReturnObject(CInt(palette.GetValue(palettePosition, 0))).Intercept(hitPoint.X, hitPoint.Y, actorMatrix, currentDistance) Then
 							If currentDistance < closestDistance Then
@@ -1033,7 +1034,7 @@ Public Class Scenario
 				Me.AddObject("machines", "machine palette", tagIndex, pX, pY)
 			Case "device_control"
 				Me.AddObject("controls", "control palette", tagIndex, pX, pY)
-			Case "light_fixture"
+			Case "device_light_fixture"
 				Me.AddObject("light fixtures", "light fixtures palette", tagIndex, pX, pY)
 			Case "sound_scenery"
 				Me.AddObject("sound scenery", "sound scenery palette", tagIndex, pX, pY)
@@ -1199,6 +1200,7 @@ Public Class Scenario
 			Dim xpeField As Xpe.Field = currentField.FieldByName(fieldname)
 
 			CopyBlock(subField, subBlock, xpeField, palette, layers)
+			currentBlock.SetValue(subBlock, hitIndex(0), currentField(fieldname))
 		End If
 	End Sub
 
@@ -1209,7 +1211,7 @@ Public Class Scenario
 		Dim rs As ToolStripMenuItem = DirectCast(sender, ToolStripMenuItem)
 		Dim hitPoint As Point = CType(rs.Owner.Tag, Drawing.Point)
 		Dim tagForm As New frmTag()
-		DisplayTreeDB(tagForm.trvTags, My.Computer.FileSystem.GetFiles(appSettings.XboxTagFolder, FileIO.SearchOption.SearchAllSubDirectories, "*.scenery", "*.biped", "*.vehicle", "*.item_collection", "*.weapon", "*.device_machine", "*.device_control", "*.light_fixture", "*.sound_scenery"))
+		DisplayTreeDB(tagForm.trvTags, My.Computer.FileSystem.GetFiles(appSettings.XboxTagFolder, FileIO.SearchOption.SearchAllSubDirectories, "*.scenery", "*.biped", "*.vehicle", "*.item_collection", "*.weapon", "*.device_machine", "*.device_control", "*.device_light_fixture", "*.sound_scenery"))
 		If tagForm.ShowDialog() = DialogResult.OK Then
 
 
@@ -1235,7 +1237,7 @@ Public Class Scenario
 					Me.AddObject("machines", "machine palette", tagIndex, hitPoint.X, hitPoint.Y)
 				Case "device_control"
 					Me.AddObject("controls", "control palette", tagIndex, hitPoint.X, hitPoint.Y)
-				Case "light_fixture"
+				Case "device_light_fixture"
 					Me.AddObject("light fixtures", "light fixtures palette", tagIndex, hitPoint.X, hitPoint.Y)
 				Case "sound_scenery"
 					Me.AddObject("sound scenery", "sound scenery palette", tagIndex, hitPoint.X, hitPoint.Y)
@@ -1282,7 +1284,7 @@ Public Class Scenario
 					Me.ChangeObject("machines", "machine palette", tagIndex)
 				Case "device_control"
 					Me.ChangeObject("controls", "control palette", tagIndex)
-				Case "light_fixture"
+				Case "device_light_fixture"
 					Me.ChangeObject("light fixtures", "light fixtures palette", tagIndex)
 				Case "sound_scenery"
 					Me.ChangeObject("sound scenery", "sound scenery palette", tagIndex)
@@ -1331,7 +1333,7 @@ Public Class Scenario
 
 			Dim xpeField As Xpe.Field = currentField.FieldByName(fieldname)
 
-			Me.ChangeObject(subField, subBlock, xpeField, palette, layers, value)
+			Me.ChangeITMC(subField, subBlock, xpeField, palette, layers, value)
 		End If
 	End Sub
 
@@ -1439,6 +1441,7 @@ Public Class Scenario
 			Dim xpeField As Xpe.Field = currentField.FieldByName(fieldname)
 
 			DeleteBlock(subField, subBlock, xpeField, palette, layers)
+			currentBlock.SetValue(subBlock, hitIndex(0), currentField(fieldname))
 		End If
 	End Sub
 
