@@ -130,6 +130,8 @@ Public Class MapWriter
                 Case "f", "i", "s"
                     _w.Position = here
                     If f.Count = 0 Then _w.Write(If(f.Kind = "f", CSng(v), If(f.Kind = "i", CInt(v), CObj(CShort(v))))) Else _w.WriteArray(v)
+                Case "p"
+                    _w.Position = here : _w.Write(CType(v, Byte()))
                 Case "b"
                     _w.Position = here : _w.Write(CByte(v))
                 Case "str"
