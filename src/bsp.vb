@@ -45,14 +45,15 @@ Public Class bsp
     ''' <summary>
     ''' Material row b: its triangles are the "surface count" rows of the BSP's surfaces from row
     ''' "surfaces" on, each three indexes into its own vertices. Its uncompressed vertices hold the
-    ''' rendered vertices (56 bytes: position, normal, binormal, tangent, u, v), then, when the BSP
-    ''' is lightmapped, as many lightmap vertices (20 bytes: normal, u, v), whose u, v go to u2, v2.
+    ''' rendered vertices (56 bytes: position, normal, binormal, tangent, u, v; as many as the count at
+    ''' byte 4 of its "vertex buffer"), then, when the BSP is lightmapped, as many lightmap vertices
+    ''' (20 bytes: normal, u, v), whose u, v go to u2, v2.
     ''' </summary>
     Private Function NewMaterial(ByVal rows As Array, ByVal b As Integer, ByVal field As Xpe.Field, ByVal surfaces As Array) As Material
         Dim m As New Material With {.Shader = ReturnShader(rows.GetValue(b, field("shader"))), .bBox_Min = New Vector3(Single.MaxValue, Single.MaxValue, Single.MaxValue), .bBox_Max = New Vector3(Single.MinValue, Single.MinValue, Single.MinValue)}
         Dim first As Integer = rows.GetValue(b, field("surfaces")), count As Integer = rows.GetValue(b, field("surface count"))
         Dim data() As Byte = rows.GetValue(b, field("uncompressed vertices"))
-        Dim n As Integer = VertexCount(rows.GetValue(b, field("vertex buffer")))
+        Dim n As Integer = BitConverter.ToInt32(rows.GetValue(b, field("vertex buffer")), 4)
         If count = 0 OrElse n = 0 Then Return m
 
         Dim f = Function(offset As Integer) BitConverter.ToSingle(data, offset)
@@ -75,13 +76,6 @@ Public Class bsp
         m.lMesh.LockIndexBuffer(LockFlags.None).WriteRange(indices)
         m.lMesh.UnlockIndexBuffer()
         Return m
-    End Function
-
-    ''' <summary>
-    ''' The vertex count of a "vertex buffer" header: 20 bytes, the count at byte 4.
-    ''' </summary>
-    Private Shared Function VertexCount(ByVal header As Byte()) As Integer
-        Return BitConverter.ToInt32(header, 4)
     End Function
 
     ''' <summary>
