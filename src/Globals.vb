@@ -17,8 +17,7 @@ Public Module Globals
     ''' </summary>
     Public Sub LoadFiles()
         If IO.Directory.Exists(appSettings.XboxTagFolder) Then
-            ' Listed with the "\" separator that the program's paths use.
-            files = New ObjectModel.ReadOnlyCollection(Of String)(My.Computer.FileSystem.GetFiles(appSettings.XboxTagFolder, FileIO.SearchOption.SearchAllSubDirectories, "*.*").Select(Function(f) f.Replace(IO.Path.DirectorySeparatorChar, "\"c)).ToList())
+            files = My.Computer.FileSystem.GetFiles(appSettings.XboxTagFolder, FileIO.SearchOption.SearchAllSubDirectories, "*.*")
         Else
             files = New ObjectModel.ReadOnlyCollection(Of String)(New List(Of String))
         End If

@@ -24,9 +24,7 @@ Public Module Program
             Fill(h, MagicInterface.tagDefinitions(fourCC), t.Values)
             h.ToTagFile(file)
         Next
-        ' The program builds paths with "\", so the folders are given that way too (MONO_IOMAP=all maps them).
-        Dim win As String = folder.Replace(Path.DirectorySeparatorChar, "\"c)
-        Dim s As New Settings With {.XboxTagFolder = win & "\tags", .CETagFolder = win & "\tags_ce", .CEMapFolder = win, .XboxMapFolder = win}
+        Dim s As New Settings With {.XboxTagFolder = Path.Combine(folder, "tags"), .CETagFolder = Path.Combine(folder, "tags_ce"), .CEMapFolder = folder, .XboxMapFolder = folder}
         Using f As New FileStream(Path.Combine(folder, "settings.xml"), FileMode.Create)
             Call New Xml.Serialization.XmlSerializer(GetType(Settings)).Serialize(f, s)
         End Using

@@ -47,7 +47,7 @@ Public Class WebTests
                 dlg.Button2.PerformClick()
             End Using
             Assert.Equal(tags, Settings.Load().XboxTagFolder)
-            Assert.Equal({Path.Combine(tags, "a.scenery").Replace("/", "\")}, files)
+            Assert.Equal({Path.Combine(tags, "a.scenery")}, files)
             Using dlg As New frmSettings
                 dlg.Show()
                 dlg.SettingsGrid.SelectedObject.XboxTagFolder = "elsewhere"
