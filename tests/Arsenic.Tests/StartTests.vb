@@ -14,3 +14,15 @@ Public Class StartTests
         form.Dispose()
     End Sub
 End Class
+
+Public Class AboutTests
+    ''' <summary>Job 14: the About box shows the program's title, version, company and copyright, and its text.</summary>
+    <Fact>
+    Public Sub AboutBoxShowsTheAssemblyInformation()
+        Using about As New frmAbout
+            about.Show()
+            Assert.Equal({"About Arsenic", "Arsenic", "Version 1.0.0.0", "Copyright © 2026", "The Arsenic authors"}, {about.Text, about.LabelProductName.Text, about.LabelVersion.Text, about.LabelCopyright.Text, about.LabelCompanyName.Text})
+            Assert.StartsWith("Arsenic edits map and tag files", about.RichTextBox1.Text)
+        End Using
+    End Sub
+End Class
