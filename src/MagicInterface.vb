@@ -84,7 +84,8 @@ Public Module MagicInterface
             Dim t As TreeNode
             For e = 0 To tagDb.Count - 1
                 t = New TreeNode
-                Dim n As String = tagDb(e).Replace((Globals.appSettings.XboxTagFolder + "\"), "")
+                ' Both the list and the folder setting are read with "\" separators, as the program writes paths.
+                Dim n As String = tagDb(e).Replace(IO.Path.DirectorySeparatorChar, "\"c).Replace(Globals.appSettings.XboxTagFolder.Replace(IO.Path.DirectorySeparatorChar, "\"c) + "\", "")
                 Dim s As String() = n.Split(("\"))
                 Array.Resize(s, s.Length - 1)
                 t.Text = n.Substring(n.LastIndexOf("\") + 1).TrimEnd(vbNullString)
