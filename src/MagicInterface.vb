@@ -84,8 +84,7 @@ Public Module MagicInterface
             Dim t As TreeNode
             For e = 0 To tagDb.Count - 1
                 t = New TreeNode
-                ' Both the list and the folder setting are read with "\" separators, as the program writes paths.
-                Dim n As String = tagDb(e).Replace(IO.Path.DirectorySeparatorChar, "\"c).Replace(Globals.appSettings.XboxTagFolder.Replace(IO.Path.DirectorySeparatorChar, "\"c) + "\", "")
+                Dim n As String = tagDb(e).Replace(IO.Path.DirectorySeparatorChar, "\").Replace((Globals.appSettings.XboxTagFolder.Replace(IO.Path.DirectorySeparatorChar, "\") + "\"), "")
                 Dim s As String() = n.Split(("\"))
                 Array.Resize(s, s.Length - 1)
                 t.Text = n.Substring(n.LastIndexOf("\") + 1).TrimEnd(vbNullString)
