@@ -72,6 +72,7 @@ Namespace Direct3D9
         Inherits ComObject
 
         Private ReadOnly window As Control
+        Private Shared ReadOnly retrace As Stopwatch = Stopwatch.StartNew()
         Private ReadOnly transforms As New Dictionary(Of TransformState, Matrix)
         Private ReadOnly states As New Dictionary(Of RenderState, Integer)
         Private ReadOnly stageStates As New Dictionary(Of Integer, Integer)
@@ -153,7 +154,10 @@ Namespace Direct3D9
         Public Sub EndScene()
         End Sub
 
+        ''' <summary>Shows nothing, but waits for the next 1/60 s retrace, as the Default presentation interval does.</summary>
         Public Sub Present()
+            Dim frame As Long = Stopwatch.Frequency \ 60
+            Threading.Thread.Sleep(CInt((frame - retrace.ElapsedTicks Mod frame) * 1000 \ Stopwatch.Frequency))
         End Sub
 
         Public Function GetBackBuffer(swapChain As Integer, backBuffer As Integer) As Surface
