@@ -52,7 +52,7 @@ Public Class frmMain
         trvTags.Nodes.Clear()
         SelectedScenario = Nothing
         SelectedModel = Nothing
-        If Managers.ShaderManager IsNot Nothing Then Managers.Clear()
+        Managers.Clear()
         MagicInterface.CloseMap()
     End Sub
 
