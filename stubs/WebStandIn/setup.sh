@@ -21,11 +21,12 @@ if [ ! -f "$bin/tracker.pfx" ]; then
   # Mono reads only the older PKCS#12 encryption.
   openssl pkcs12 -export -in "$bin/tracker.crt" -inkey "$bin/tracker.key" -out "$bin/tracker.pfx" -passout pass: \
     -keypbe PBE-SHA1-3DES -certpbe PBE-SHA1-3DES -macalg sha1
-  # cert-sync puts it in Mono's store (update-ca-certificates skips a replaced file).
-  cp "$bin/tracker.crt" /usr/local/share/ca-certificates/arsenic-tracker.crt
-  update-ca-certificates >/dev/null 2>&1
-  cert-sync --quiet /etc/ssl/certs/ca-certificates.crt
 fi
+# Trusted on every run, so this checkout's certificate is the one trusted; cert-sync puts it in Mono's
+# store (update-ca-certificates skips a replaced file).
+cp "$bin/tracker.crt" /usr/local/share/ca-certificates/arsenic-tracker.crt
+update-ca-certificates >/dev/null 2>&1
+cert-sync --quiet /etc/ssl/certs/ca-certificates.crt
 dotnet build "$here/WebStandIn.vbproj" -nologo -v q -clp:NoSummary
 if [ -n "$1" ]; then
   stop
