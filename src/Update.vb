@@ -13,6 +13,8 @@ Module Update
             End If
         Catch ex As System.Net.NetworkInformation.PingException
             Return False
+        Catch ex As System.Net.Sockets.SocketException
+            Return False
         End Try
 
         Dim loc As String = "http://www.updates.example/downloads/arsenic/updates/"

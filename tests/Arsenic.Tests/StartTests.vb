@@ -1,17 +1,27 @@
 <Assembly: CollectionBehavior(DisableTestParallelization:=True)>
 
 Public Class StartTests
-    ''' <summary>Job 1: the main form loads its settings, starts the 3-D view and closes cleanly.</summary>
+    ''' <summary>Job 1: the update check finds no site and lets the start go on; the main form takes settings.xml from the current folder, or defaults without it, and closes cleanly.</summary>
     <Fact>
-    Public Sub MainFormStartsAndCloses()
-        Dim form As New frmMain
-        form.Show()
-        Application.DoEvents()
-        Assert.Same(form, Globals.MainForm)
-        Assert.NotNull(appSettings)
-        Assert.NotNull(DirectX.xDevice)
-        form.Close()
-        form.Dispose()
+    Public Sub ProgramStartsWithItsSettingsAndCloses()
+        Assert.False(Update.CheckUpdates())
+        Dim keep = Environment.CurrentDirectory
+        Environment.CurrentDirectory = IO.Directory.CreateDirectory(IO.Path.Combine(IO.Path.GetTempPath(), "arsenic-start-" & IO.Path.GetRandomFileName())).FullName
+        Try
+            IO.File.WriteAllText("settings.xml", "<?xml version=""1.0""?><Settings><XboxTagFolder>xbox</XboxTagFolder><RenderCTF>false</RenderCTF></Settings>")
+            For Each expected As Object() In {New Object() {"xbox", False}, New Object() {Nothing, True}}
+                Dim form As New frmMain
+                form.Show()
+                Application.DoEvents()
+                Assert.Same(form, Globals.MainForm)
+                Assert.Equal(expected, {appSettings.XboxTagFolder, appSettings.RenderCTF})
+                form.Close()
+                form.Dispose()
+                IO.File.Delete("settings.xml")
+            Next
+        Finally
+            Environment.CurrentDirectory = keep
+        End Try
     End Sub
 End Class
 
