@@ -92,6 +92,7 @@ Public Module MagicInterface
                 t.Tag = "DBTAG"
                 AddNode(s, 0, .Nodes, t)
             Next
+            .Sort()
             .EndUpdate()
         End With
     End Sub

@@ -47,6 +47,8 @@ Public Class frmMain
     End Sub
 
     Public Sub CloseMap()
+        ' Mono's TabControl fails to clear its pages while the focus is inside one.
+        ActiveControl = trvTags
         tabManager.TabPages.Clear()
         mnuBSP.DropDownItems.Clear()
         trvTags.Nodes.Clear()

@@ -21,11 +21,14 @@ Namespace Global.Magic.Core
             Me.ID = id
         End Sub
 
-        ''' <summary>The first field of that name; Nothing for an unknown or Nothing name, whose set is ignored.</summary>
+        ''' <summary>
+        ''' The first field of that name, a vector as Single(), Integer() or Short() (ShaderModel keeps colours so);
+        ''' Nothing for an unknown or Nothing name, whose set is ignored.
+        ''' </summary>
         Default Public Property Item(name As String) As Object
             Get
                 Dim i As Integer = If(name Is Nothing, -1, _xpe.IndexByName(name))
-                Return If(i < 0, Nothing, Values(i))
+                Return If(i < 0, Nothing, _xpe.Children(i).Typed(Item(i)))
             End Get
             Set(value As Object)
                 Dim i As Integer = If(name Is Nothing, -1, _xpe.IndexByName(name))
@@ -33,9 +36,15 @@ Namespace Global.Magic.Core
             End Set
         End Property
 
+        ''' <summary>
+        ''' The field as ctrTag edits it: a vector as a copy in Object(), which takes the typed text and keeps the
+        ''' tag's numbers until it is set back; a block as the tag's own, its cells in their storage form again
+        ''' (a position written whole as Single() becomes an Object() that ctrReflexive can type into).
+        ''' </summary>
         Default Public Property Item(index As Integer) As Object
             Get
-                Return Values(index)
+                If TypeOf Values(index) Is Object() Then Return CType(Values(index), Object()).Clone()
+                Return If(TypeOf Values(index) Is Array, _xpe.Children(index).Coerce(Values(index), Nothing), Values(index))
             End Get
             Set(value As Object)
                 Values(index) = _xpe.Children(index).Coerce(value, Values(index))

@@ -283,9 +283,9 @@ Namespace Global.Magic.Core
             ''' <summary>A fresh value of this field's shape (no cell is left Nothing).</summary>
             Friend Function DefaultValue() As Object
                 Select Case Kind
-                    Case "f" : Return If(Count = 0, CObj(0.0F), New Single(Count - 1) {})
-                    Case "i" : Return If(Count = 0, CObj(0), New Integer(Count - 1) {})
-                    Case "s" : Return If(Count = 0, CObj(0S), New Short(Count - 1) {})
+                    Case "f" : Return If(Count = 0, CObj(0.0F), Coerce(New Single(Count - 1) {}, Nothing))
+                    Case "i" : Return If(Count = 0, CObj(0), Coerce(New Integer(Count - 1) {}, Nothing))
+                    Case "s" : Return If(Count = 0, CObj(0S), Coerce(New Short(Count - 1) {}, Nothing))
                     Case "b" : Return CByte(0)
                     Case "ref" : Return -1
                     Case "blk" : Return Xpe.DefaultValue(FieldType.Reflexive, 0, _children.Length)
@@ -299,9 +299,9 @@ Namespace Global.Magic.Core
             ''' <summary>Reads a value that lies wholly in the field's own bytes (not a block, reference or data).</summary>
             Friend Function ReadSimple(r As EndianReader) As Object
                 Select Case Kind
-                    Case "f" : Return If(Count = 0, CObj(r.ReadSingle), r.ReadSingleArray(Count))
-                    Case "i" : Return If(Count = 0, CObj(r.ReadInt32), r.ReadInt32Array(Count))
-                    Case "s" : Return If(Count = 0, CObj(r.ReadInt16), r.ReadInt16Array(Count))
+                    Case "f" : Return If(Count = 0, CObj(r.ReadSingle), Coerce(r.ReadSingleArray(Count), Nothing))
+                    Case "i" : Return If(Count = 0, CObj(r.ReadInt32), Coerce(r.ReadInt32Array(Count), Nothing))
+                    Case "s" : Return If(Count = 0, CObj(r.ReadInt16), Coerce(r.ReadInt16Array(Count), Nothing))
                     Case "b" : Return r.ReadByte
                     Case "str" : Return r.ReadString(32).Split(ChrW(0))(0)
                     Case "p" : Return r.ReadBytes(Count)
@@ -309,20 +309,57 @@ Namespace Global.Magic.Core
                 End Select
             End Function
 
-            ''' <summary>An array or object as given; a scalar (typed text, Integer) in the field's storage type.</summary>
+            ''' <summary>
+            ''' A value set through the tag, in the field's storage. Typed text becomes its number, and text that is
+            ''' no number yet ("-", "") keeps old, or 0 where old is no longer known. A vector becomes an Object()
+            ''' of its numbers, which the editors can type into; a block's cells (nested blocks too) are converted
+            ''' in place, each by its column.
+            ''' </summary>
             Friend Function Coerce(value As Object, old As Object) As Object
+                If Kind = "blk" AndAlso TypeOf value Is Array AndAlso CType(value, Array).Rank = 2 Then
+                    Dim rows As Array = value
+                    For r As Integer = 0 To rows.GetLength(0) - 1
+                        For c As Integer = 0 To Math.Min(rows.GetLength(1), _children.Length) - 1
+                            rows.SetValue(_children(c).Coerce(rows.GetValue(r, c), Nothing), r, c)
+                        Next
+                    Next
+                    Return rows
+                End If
+                If Count > 0 AndAlso (Kind = "f" OrElse Kind = "i" OrElse Kind = "s") AndAlso TypeOf value Is Array Then
+                    Dim elements As Object() = If(TypeOf value Is Object(), value, CType(value, Array).Cast(Of Object)().ToArray())
+                    For k As Integer = 0 To elements.Length - 1
+                        elements(k) = Number(elements(k), If(TypeOf old Is Array AndAlso old IsNot value AndAlso k < old.Length, old(k), Nothing))
+                    Next
+                    Return elements
+                End If
                 If TypeOf value Is Array OrElse value Is Nothing Then Return value
+                Return Number(value, old)
+            End Function
+
+            ''' <summary>A vector as the program reads it by name: Single(), Integer() or Short(); any other value as it is.</summary>
+            Friend Function Typed(value As Object) As Object
+                If Not TypeOf value Is Object() Then Return value
+                Dim elements As Object() = value
+                Select Case Kind
+                    Case "f" : Return Array.ConvertAll(elements, Function(e) CSng(e))
+                    Case "i" : Return Array.ConvertAll(elements, Function(e) CInt(e))
+                    Case Else : Return Array.ConvertAll(elements, Function(e) CShort(e))
+                End Select
+            End Function
+
+            ''' <summary>A scalar (or a vector's element) in the field's storage type; old, or 0, for text that is no number.</summary>
+            Private Function Number(value As Object, old As Object) As Object
                 Try
                     Select Case Kind
-                        Case "f" : If Count = 0 Then Return CSng(value)
-                        Case "i", "ref" : If Count = 0 Then Return CInt(value)
-                        Case "s" : If Count = 0 Then Return BitConverter.ToInt16(BitConverter.GetBytes(CInt(value)), 0)
-                        Case "b" : Return CByte(CInt(value) And &HFF)
+                        Case "f" : Return If(TypeOf value Is Single, value, CSng(value))
+                        Case "i", "ref" : Return If(TypeOf value Is Integer, value, CInt(value))
+                        Case "s" : Return If(TypeOf value Is Short, value, BitConverter.ToInt16(BitConverter.GetBytes(CInt(value)), 0))
+                        Case "b" : Return If(TypeOf value Is Byte, value, CByte(CInt(value) And &HFF))
                         Case "str" : Return CStr(value)
                     End Select
                     Return value
                 Catch ex As Exception When TypeOf ex Is InvalidCastException OrElse TypeOf ex Is OverflowException
-                    Return old ' text typed half-way, such as "-" or ""
+                    Return Number(If(TypeOf old Is String, Nothing, old), Nothing)
                 End Try
             End Function
         End Class

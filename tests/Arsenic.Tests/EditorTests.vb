@@ -5,17 +5,18 @@
 Public Class EditorTests
     Implements IDisposable
 
-    Private ReadOnly form As New frmMain
+    Private ReadOnly form As New frmMain, current As String = Environment.CurrentDirectory
 
     Public Sub New()
+        Environment.CurrentDirectory = SampleMap.Folder()
         form.Show()
-        SampleMap.Open(form.trvTags)
-        LoadFiles()
+        form.OpenMap(IO.Path.Combine(SampleMap.Folder(), "sample.map"))
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
         form.Close()
         form.Dispose()
+        Environment.CurrentDirectory = current
     End Sub
 
     ''' <summary>Opens the tag as a double-click in the tree does, and gives its tab's editor.</summary>
@@ -42,11 +43,19 @@ Public Class EditorTests
         Row(Of ctrValue3)(editor, colour).txtValue2.Text = "0.25"
         Assert.Equal(2.5F, tag(scale))
         Assert.Equal(0.25F, tag(colour)(1))
-        Assert.Equal(2, changes)
+        Row(Of ctrValue3)(editor, colour).txtValue2.Text = "-"
+        Assert.Equal(0.25F, tag(colour)(1))
+        Row(Of ctrValue3)(editor, colour).txtValue2.Text = "-0.2"
+        Assert.Equal(-0.2F, tag(colour)(1))
+        Assert.Equal(4, changes)
         Open("scenery\rock\rock", "scen")
         Assert.Same(editor, Open("shaders\sample\ground", "senv"))
         Assert.Equal(2, form.tabManager.Documents.Length)
         Assert.Equal("2.5", Row(Of ctrValue1)(editor, scale).txtValue.Text)
+        Row(Of ctrValue1)(editor, scale).txtValue.Focus()
+        Assert.True(Row(Of ctrValue1)(editor, scale).txtValue.Focused)
+        form.CloseMap()
+        Assert.Empty(form.tabManager.TabPages)
     End Sub
 
     ''' <summary>Job 4: rows added, edited, copied, pasted and deleted change the tag's block, nested blocks too; a block collapses.</summary>
@@ -64,13 +73,18 @@ Public Class EditorTests
         Assert.Equal(3, CInt(scnr("netgame flags")(5, team)))
         flags.btnPaste.PerformClick()
         Assert.Equal(7, scnr("netgame flags").GetLength(0))
-        Assert.Equal(New Single() {9, 0, 0}, scnr("netgame flags")(6, 0))
+        Assert.Equal(New Object() {9.0F, 0.0F, 0.0F}, scnr("netgame flags")(6, 0))
         Row(Of ctrValue3)(flags.pnlControls, 0).txtValue.Text = "4"
-        Assert.Equal(New Single() {9, 0, 0}, scnr("netgame flags")(1, 0))
+        Assert.Equal(New Object() {9.0F, 0.0F, 0.0F}, scnr("netgame flags")(1, 0))
         flags.cmbBlockIndex.SelectedIndex = 0
         flags.btnDeleteChunk.PerformClick()
         Assert.Equal(6, scnr("netgame flags").GetLength(0))
-        Assert.Equal(New Single() {9, 0, 0}, scnr("netgame flags")(0, 0))
+        Assert.Equal(New Object() {9.0F, 0.0F, 0.0F}, scnr("netgame flags")(0, 0))
+        Dim weaponType As TextBox = Row(Of ctrValue1)(Row(Of ctrReflexive)(editor, scnr.Xpe.IndexByName("weapons")).pnlControls, 0).txtValue
+        weaponType.Text = ""
+        DirectX.Render()
+        weaponType.Text = "1"
+        Assert.Equal(1S, scnr("weapons")(0, 0))
 
         Dim field As Xpe.Field = scnr.Xpe.FieldByName("encounters")
         Dim squads As Integer = field("squads"), moves As Integer = field.FieldByName("squads")("move positions")
@@ -94,12 +108,13 @@ Public Class EditorTests
         Dim field As Integer = rock.Xpe.IndexByName("modifier shader")
         Dim editor As ctrTag = Open("scenery\rock\rock", "scen")
         Dim reference As ctrReference = Row(Of ctrReference)(editor, field)
-        Dim answered As Boolean = False
+        Dim answered As Boolean = False, top As String() = Nothing
         Dim clock As New Timer With {.Interval = 50}
         AddHandler clock.Tick, Sub()
                                    Dim picker As frmTag = Application.OpenForms.OfType(Of frmTag)().FirstOrDefault()
                                    If picker Is Nothing Then Exit Sub
                                    clock.Stop()
+                                   top = picker.trvTags.Nodes.Cast(Of TreeNode)().Select(Function(n) n.Text).ToArray()
                                    Dim shaders As TreeNode = picker.trvTags.Nodes.Cast(Of TreeNode)().First(Function(n) n.Text = "shaders")
                                    picker.trvTags.SelectedNode = shaders
                                    Assert.False(picker.Button1.Enabled)
@@ -110,6 +125,7 @@ Public Class EditorTests
         clock.Start()
         reference.txtBrowse.PerformClick()
         Assert.True(answered)
+        Assert.Equal(top.OrderBy(Function(t) t, StringComparer.OrdinalIgnoreCase), top)
         Dim moss As Integer = magicMap.Library.IndexByName("shaders\sample\moss", "senv")
         Assert.NotEqual(-1, moss)
         Assert.Equal(moss, rock(field))

@@ -103,7 +103,7 @@ Public Class ViewTests
     End Function
 
     ''' <summary>Within 0.02: the centre pixel's ray may pass half a pixel from the aimed point.</summary>
-    Private Shared Sub Near(expected As Vector3, actual As Single())
+    Private Shared Sub Near(expected As Vector3, actual As Object())
         Assert.Equal(expected.X, actual(0), 0.02)
         Assert.Equal(expected.Y, actual(1), 0.02)
         Assert.Equal(expected.Z, actual(2), 0.02)
