@@ -1,4 +1,3 @@
-Imports System.IO
 ''' <summary>
 ''' The main window: the map's tag tree, the tag tabs and the 3-D view, with the menus that start
 ''' each job.

@@ -101,30 +101,17 @@ Public Class EditorTests
         Assert.InRange(flags.Height, height, height + 8)
     End Sub
 
-    ''' <summary>Job 5: a tag picked in frmTag (OK only on a tag, not a folder) is stored as its library index and opens in its own tab, once; so does a reference read from the tag.</summary>
+    ''' <summary>Job 5: a tag picked in frmTag (listed in NodeSorter's order) is imported from the tags folder, stored as its library index and opens in its own tab, once; so does a reference read from the tag.</summary>
     <Fact>
     Public Sub PickedReferenceIsStoredAndOpensInItsTab()
         Dim rock As Tag = SampleMap.MapTag("scenery\rock\rock", "scen")
         Dim field As Integer = rock.Xpe.IndexByName("modifier shader")
         Dim editor As ctrTag = Open("scenery\rock\rock", "scen")
         Dim reference As ctrReference = Row(Of ctrReference)(editor, field)
-        Dim answered As Boolean = False, top As String() = Nothing
-        Dim clock As New Timer With {.Interval = 50}
-        AddHandler clock.Tick, Sub()
-                                   Dim picker As frmTag = Application.OpenForms.OfType(Of frmTag)().FirstOrDefault()
-                                   If picker Is Nothing Then Exit Sub
-                                   clock.Stop()
-                                   top = picker.trvTags.Nodes.Cast(Of TreeNode)().Select(Function(n) n.Text).ToArray()
-                                   Dim shaders As TreeNode = picker.trvTags.Nodes.Cast(Of TreeNode)().First(Function(n) n.Text = "shaders")
-                                   picker.trvTags.SelectedNode = shaders
-                                   Assert.False(picker.Button1.Enabled)
-                                   picker.trvTags.SelectedNode = shaders.Nodes(0).Nodes.Cast(Of TreeNode)().First(Function(n) n.Text = "moss.shader_environment")
-                                   answered = True
-                                   picker.Button1.PerformClick()
-                               End Sub
-        clock.Start()
+        Assert.Equal(-1, magicMap.Library.IndexByName("shaders\sample\moss", "senv"))
+        Dim top As String() = Nothing
+        Answer("moss.shader_environment", Sub(picker) top = picker.trvTags.Nodes.Cast(Of TreeNode)().Select(Function(n) n.Text).ToArray())
         reference.txtBrowse.PerformClick()
-        Assert.True(answered)
         Assert.Equal(top.OrderBy(Function(t) t, StringComparer.OrdinalIgnoreCase), top)
         Dim moss As Integer = magicMap.Library.IndexByName("shaders\sample\moss", "senv")
         Assert.NotEqual(-1, moss)

@@ -77,23 +77,6 @@ Public Class ViewTests
         cm.Items.Cast(Of ToolStripItem)().First(Function(i) i.Text = item).PerformClick()
     End Sub
 
-    ''' <summary>Answers the next frmTag with the tag file whose path ends with file.</summary>
-    Private Shared Sub Answer(file As String)
-        Dim timer As New Timer With {.Interval = 50}
-        AddHandler timer.Tick, Sub()
-                                   Dim picker As frmTag = Application.OpenForms.OfType(Of frmTag)().FirstOrDefault()
-                                   If picker Is Nothing Then Exit Sub
-                                   timer.Stop()
-                                   picker.trvTags.SelectedNode = Leaves(picker.trvTags.Nodes).First(Function(n) n.FullPath.EndsWith(file))
-                                   picker.Button1.PerformClick()
-                               End Sub
-        timer.Start()
-    End Sub
-
-    Private Shared Function Leaves(nodes As TreeNodeCollection) As IEnumerable(Of TreeNode)
-        Return nodes.Cast(Of TreeNode)().SelectMany(Function(n) If(n.Nodes.Count = 0, {n}, Leaves(n.Nodes)))
-    End Function
-
     Private Shared Function Count(block As String) As Integer
         Return CType(SelectedScenario.scnrTag(block), Array).GetLength(0)
     End Function
@@ -293,12 +276,17 @@ Public Class ViewTests
     <Fact>
     Public Sub MenuAddsAndChangesObjectsAndSwapsTheShader()
         Aim(New Vector3(5, -9, 4), Floor)
-        Answer("launcher.weapon")
+        Answer("crate.scenery")
         Menu(Centre, "Add Object")
-        Dim weapons As Integer = Count("weapons") - 1, palette As Integer = Count("weapon palette") - 1
-        Assert.Equal(magicMap.Library.IndexByName("weapons\launcher\launcher", "weap"), CInt(Cell("weapon palette", palette, "name^")))
-        Assert.Equal(palette, CInt(Cell("weapons", weapons, "type")))
-        Near(Floor, Cell("weapons", weapons, "position"))
+        Dim scenery As Integer = Count("scenery") - 1, palette As Integer = Count("scenery palette") - 1
+        Dim crate As Integer = magicMap.Library.IndexByName("scenery\crate\crate", "scen")
+        Assert.Equal(crate, CInt(Cell("scenery palette", palette, "name^")))
+        Assert.Equal(palette, CInt(Cell("scenery", scenery, "type")))
+        Near(Floor, Cell("scenery", scenery, "position"))
+        Dim model As Tag = magicMap.Library(magicMap.Library(crate)("model")) ' imported from the Xbox tags, its model from the CE ones
+        Assert.Equal("objects\crate\crate", model.Name)
+        Assert.Equal(magicMap.Library.IndexByName("shaders\sample\box", "soso"), CInt(model("shaders")(0, 0)))
+        DirectX.Render()
 
         AimAt(New Vector3(6, -4, 0.5))
         Click(Centre)

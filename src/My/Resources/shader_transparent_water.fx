@@ -1,2 +1,2 @@
-// Placeholder effect: the SlimDX stand-in does not compile effects; it keeps the bytes and runs one pass.
+// Placeholder effect: the SlimDX stand-in neither reads nor compiles effects; each runs one pass that draws nothing.
 technique Placeholder { pass P0 { } }

@@ -49,7 +49,7 @@ Namespace Direct3D9
     End Enum
 
     Public Enum ImageFileFormat
-        Bmp = 0 : Jpg = 1 : Png = 3
+        Jpg = 1
     End Enum
 
     <Flags> Public Enum ShaderFlags

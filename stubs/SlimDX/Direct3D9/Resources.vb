@@ -2,10 +2,7 @@
 ' queries of a device that draws nothing. Textures keep their DDS bytes; a back buffer saves as an image.
 Namespace Direct3D9
     Public Class EffectHandle
-        Private ReadOnly name As String
-
         Public Sub New(name As String)
-            Me.name = name
         End Sub
 
         Public Shared Widening Operator CType(name As String) As EffectHandle
@@ -125,11 +122,11 @@ Namespace Direct3D9
             Description = New SurfaceDescription With {.Width = width, .Height = height, .Format = format}
         End Sub
 
-        ''' <summary>Saves an image of the surface's size (blank: nothing is drawn), through a managed stream so that
+        ''' <summary>Saves a JPEG image (the one format the program asks for) of the surface's size (blank: nothing is drawn), through a managed stream so that
         ''' Mono maps the path's backslashes.</summary>
         Public Shared Function ToFile(surface As Surface, fileName As String, format As ImageFileFormat) As Result
             Using image As New System.Drawing.Bitmap(surface.Description.Width, surface.Description.Height), file As New IO.FileStream(fileName, IO.FileMode.Create)
-                image.Save(file, If(format = ImageFileFormat.Png, Imaging.ImageFormat.Png, If(format = ImageFileFormat.Bmp, Imaging.ImageFormat.Bmp, Imaging.ImageFormat.Jpeg)))
+                image.Save(file, Imaging.ImageFormat.Jpeg)
             End Using
             Return Result.Last
         End Function
