@@ -29,22 +29,28 @@ Namespace DirectInput
 
     Public Class Keyboard
         Inherits ComObject
+        Implements IMessageFilter
 
         Private ReadOnly held As New HashSet(Of Key)
 
         Public Sub New(input As DirectInput)
         End Sub
 
-        ''' <summary>Follows the keys of the form holding the control (KeyPreview lets its child controls' keys
-        ''' through); every key counts as released when the form loses the focus.</summary>
+        ''' <summary>Follows every key press and release that reaches the program's windows, whatever has the focus,
+        ''' before Windows Forms dispatches it; every key counts as released when the control's form loses the focus.</summary>
         Public Sub SetCooperativeLevel(control As Control, flags As CooperativeLevel)
             Dim form As Form = If(TryCast(control, Form), control?.FindForm())
             If form Is Nothing Then Return
-            form.KeyPreview = True
-            AddHandler form.KeyDown, Sub(sender, e) Track(e.KeyCode, True)
-            AddHandler form.KeyUp, Sub(sender, e) Track(e.KeyCode, False)
+            Application.AddMessageFilter(Me)
             AddHandler form.Deactivate, Sub(sender, e) held.Clear()
         End Sub
+
+        ''' <summary>WM_KEYDOWN, WM_KEYUP and their WM_SYS forms, whose WParam is the key's code; each goes on as usual.</summary>
+        Private Function PreFilterMessage(ByRef m As Message) As Boolean Implements IMessageFilter.PreFilterMessage
+            If m.Msg = &H100 OrElse m.Msg = &H104 Then Track(CType(m.WParam.ToInt32(), Keys), True)
+            If m.Msg = &H101 OrElse m.Msg = &H105 Then Track(CType(m.WParam.ToInt32(), Keys), False)
+            Return False
+        End Function
 
         Private Sub Track(code As Keys, down As Boolean)
             Dim k As Key

@@ -19,9 +19,12 @@ Public Class ViewTests
         form.Show()
         form.OpenMap(IO.Path.Combine(SampleMap.Folder(), "sample.map"))
         Application.DoEvents()
+        form.tmrRender.Stop() ' the tests draw each frame themselves
+        Application.AddMessageFilter(KeyMessages)
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
+        Application.RemoveMessageFilter(KeyMessages)
         form.Close()
         form.Dispose()
         Environment.CurrentDirectory = current
@@ -55,12 +58,38 @@ Public Class ViewTests
         Raise(form.viewport, "MouseUp", New MouseEventArgs(MouseButtons.Left, 1, p.X, p.Y, 0))
     End Sub
 
-    ''' <summary>Holds a key on the form for one frame.</summary>
-    Private Sub Press(key As Keys)
-        Raise(form, "KeyDown", New KeyEventArgs(key))
+    ''' <summary>Holds the key of that X name for one frame.</summary>
+    Private Shared Sub Press(key As String)
+        Send(key, True)
         DirectX.Render()
-        Raise(form, "KeyUp", New KeyEventArgs(key))
+        Send(key, False)
     End Sub
+
+    ''' <summary>Presses or releases the key of that X name as a user's keyboard does (through the X server's test
+    ''' extension), in a message loop that handles it as the program's own does (dialog keys first, which DoEvents skips)
+    ''' until its message has come (or two seconds have passed).</summary>
+    Private Shared Sub Send(key As String, down As Boolean)
+        Dim display As IntPtr = XOpenDisplay(IntPtr.Zero)
+        XTestFakeKeyEvent(display, XKeysymToKeycode(display, XStringToKeysym(key)), down, 0)
+        XFlush(display)
+        Using messageLoop As New ApplicationContext, timeout As New Timer With {.Interval = 2000, .Enabled = True}
+            AddHandler timeout.Tick, Sub() messageLoop.ExitThread()
+            KeyMessages.Arrived = Sub() messageLoop.ExitThread()
+            Application.Run(messageLoop)
+        End Using
+    End Sub
+
+    ''' <summary>Ends the test's message loop once a key message has come.</summary>
+    Private Class KeyMessageWatch
+        Implements IMessageFilter
+        Public Arrived As Action
+
+        Public Function PreFilterMessage(ByRef m As Windows.Forms.Message) As Boolean Implements IMessageFilter.PreFilterMessage
+            If (m.Msg = &H100 OrElse m.Msg = &H101) AndAlso Arrived IsNot Nothing Then Arrived() : Arrived = Nothing
+            Return False
+        End Function
+    End Class
+    Private Shared ReadOnly KeyMessages As New KeyMessageWatch
 
     ''' <summary>Draws frames until a second of drawing re-arms the once-a-second keys.</summary>
     Private Shared Sub WaitASecond()
@@ -100,16 +129,22 @@ Public Class ViewTests
     End Function
     <DllImport("libXtst.so.6")> Private Shared Function XTestFakeButtonEvent(display As IntPtr, button As UInteger, press As Boolean, delay As ULong) As Integer
     End Function
+    <DllImport("libXtst.so.6")> Private Shared Function XTestFakeKeyEvent(display As IntPtr, keycode As UInteger, press As Boolean, delay As ULong) As Integer
+    End Function
+    <DllImport("libX11.so.6")> Private Shared Function XStringToKeysym(name As String) As IntPtr
+    End Function
+    <DllImport("libX11.so.6")> Private Shared Function XKeysymToKeycode(display As IntPtr, keysym As IntPtr) As Byte
+    End Function
 
-    ''' <summary>Moves the X pointer to p on the viewport, or presses or releases the middle button there, as a user's mouse does.</summary>
-    Private Sub Mouse(p As Point, Optional middle As Boolean? = Nothing)
+    ''' <summary>Moves the X pointer to p on the viewport, or presses or releases the left or middle button there, as a user's mouse does.</summary>
+    Private Sub Mouse(p As Point, Optional button As MouseButtons = MouseButtons.None, Optional down As Boolean = False)
         Dim display As IntPtr = XOpenDisplay(IntPtr.Zero), at As Point = form.viewport.PointToScreen(p)
-        If middle.HasValue Then XTestFakeButtonEvent(display, 2, middle.Value, 0) Else XTestFakeMotionEvent(display, -1, at.X, at.Y, 0)
+        If button = MouseButtons.None Then XTestFakeMotionEvent(display, -1, at.X, at.Y, 0) Else XTestFakeButtonEvent(display, If(button = MouseButtons.Left, 1UI, 2UI), down, 0)
         XFlush(display)
         Dim until As Date = Now.AddSeconds(2)
         Do
             Application.DoEvents()
-        Loop Until If(middle.HasValue, ((Control.MouseButtons And MouseButtons.Middle) <> 0) = middle.Value, Control.MousePosition = at) OrElse Now > until
+        Loop Until If(button = MouseButtons.None, Control.MousePosition = at, ((Control.MouseButtons And button) <> 0) = down) OrElse Now > until
     End Sub
 #End Region
 
@@ -166,12 +201,10 @@ Public Class ViewTests
         Aim(New Vector3(0, -10, 10), Vector3.Zero)
         Mouse(Centre)
         DirectX.Render()
-        Mouse(Centre, True)
+        Mouse(Centre, MouseButtons.Middle, True)
         Dim before As Vector3 = DirectX.Camera.Position, angle As Vector3 = DirectX.Camera.Angle
-        Raise(form, "KeyDown", New KeyEventArgs(Keys.W))
-        DirectX.Render()
-        Raise(form, "KeyUp", New KeyEventArgs(Keys.W))
-        Mouse(Centre, False)
+        Press("w")
+        Mouse(Centre, MouseButtons.Middle, False)
         Dim after As Vector3 = Vector3.Add(before, Vector3.Multiply(angle, DirectX.Camera.Speed * 0.04F))
         Near(after, {DirectX.Camera.Position.X, DirectX.Camera.Position.Y, DirectX.Camera.Position.Z})
     End Sub
@@ -207,21 +240,23 @@ Public Class ViewTests
         Near(Floor, Cell("scenery", 0, "position"))
     End Sub
 
-    ''' <summary>Job 7: PageUp, Right and Down nudge by the step (0.1); numpad + makes the step 0.11.</summary>
+    ''' <summary>Job 7: after a click on the view, each arrow, from its first press, and PageUp nudge by the step (0.1); numpad + makes the step 0.11.</summary>
     <Fact>
     Public Sub NudgeKeysMoveTheObjectByTheStep()
         AimAt(New Vector3(-8, -4, 0.5))
-        Click(Centre)
-        Press(Keys.PageUp)
-        Press(Keys.Right)
-        Press(Keys.Down)
-        Near(New Vector3(-7.9, -3.9, 0.1), Cell("scenery", 0, "position"))
+        Mouse(Centre)
+        Mouse(Centre, MouseButtons.Left, True)
+        Mouse(Centre, MouseButtons.Left, False)
+        For Each nudge In {("Left", New Vector3(-8, -4.1, 0)), ("Right", New Vector3(-8, -4, 0)), ("Up", New Vector3(-8.1, -4, 0)), ("Down", New Vector3(-8, -4, 0)), ("Prior", New Vector3(-8, -4, 0.1))}
+            Press(nudge.Item1)
+            Near(nudge.Item2, Cell("scenery", 0, "position"))
+        Next
         WaitASecond()
-        Press(Keys.Add)
-        Press(Keys.PageDown)
+        Press("KP_Add")
+        Press("Next")
         WaitASecond()
-        Press(Keys.Subtract)
-        Near(New Vector3(-7.9, -3.9, -0.01), Cell("scenery", 0, "position"))
+        Press("KP_Subtract")
+        Near(New Vector3(-8, -4, -0.01), Cell("scenery", 0, "position"))
     End Sub
 
     ''' <summary>Job 8: Insert appends a copy of the selected row; Delete removes it and clears the selection.</summary>
@@ -231,10 +266,10 @@ Public Class ViewTests
         Click(Centre)
         Dim rows As Integer = Count("scenery")
         WaitASecond()
-        Press(Keys.Insert)
+        Press("Insert")
         Assert.Equal(rows + 1, Count("scenery"))
         Assert.Equal(Cell("scenery", 0, "position"), Cell("scenery", rows, "position"))
-        Press(Keys.Delete)
+        Press("Delete")
         Assert.Equal(rows, Count("scenery"))
         Assert.False(SelectedScenario.ObjectSelected)
     End Sub
@@ -321,7 +356,7 @@ Public Class ViewTests
     Public Sub HomeWritesAScreenshot()
         Dim folder As String = IO.Path.Combine(Application.StartupPath, "Screenshots")
         Dim before As String() = If(IO.Directory.Exists(folder), IO.Directory.GetFiles(folder), {})
-        Press(Keys.Home)
+        Press("Home")
         Dim shot As String = IO.Directory.GetFiles(folder).Except(before).Single()
         Using image As New Drawing.Bitmap(shot)
             Assert.Equal(xDevice.Viewport.Width, image.Width)
