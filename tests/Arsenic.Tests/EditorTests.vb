@@ -3,21 +3,7 @@
 ''' Text is typed by setting a row's box, which reports it as the user's (UserDidIt is set once the row is filled).
 ''' </summary>
 Public Class EditorTests
-    Implements IDisposable
-
-    Private ReadOnly form As New frmMain, current As String = Environment.CurrentDirectory
-
-    Public Sub New()
-        Environment.CurrentDirectory = SampleMap.Folder()
-        form.Show()
-        form.OpenMap(IO.Path.Combine(SampleMap.Folder(), "sample.map"))
-    End Sub
-
-    Public Sub Dispose() Implements IDisposable.Dispose
-        form.Close()
-        form.Dispose()
-        Environment.CurrentDirectory = current
-    End Sub
+    Inherits SampleMapForm
 
     ''' <summary>Opens the tag as a double-click in the tree does, and gives its tab's editor.</summary>
     Private Function Open(name As String, fourCC As String) As ctrTag

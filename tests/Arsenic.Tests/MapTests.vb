@@ -47,14 +47,32 @@ Public Module SampleMap
     End Function
 End Module
 
+''' <summary>The main form, started in the sample folder (its settings.xml and hashlist.md5), with sample.map opened in it.</summary>
+Public MustInherit Class SampleMapForm
+    Implements IDisposable
+
+    Protected ReadOnly form As New frmMain
+    Private ReadOnly current As String = Environment.CurrentDirectory
+
+    Protected Sub New()
+        Environment.CurrentDirectory = SampleMap.Folder()
+        form.Show()
+        form.OpenMap(IO.Path.Combine(SampleMap.Folder(), "sample.map"))
+    End Sub
+
+    Public Overridable Sub Dispose() Implements IDisposable.Dispose
+        form.Close()
+        form.Dispose()
+        Environment.CurrentDirectory = current
+    End Sub
+End Class
+
 Public Class MapTests
+    Inherits SampleMapForm
+
     ''' <summary>Job 2: the map opened in the main form shows its tags in the tree by folder, with extensions; Close Map empties the tree and releases the map.</summary>
     <Fact>
     Public Sub OpenMapShowsTagsByFolderAndCloses()
-        Dim current As String = Environment.CurrentDirectory, form As New frmMain
-        Environment.CurrentDirectory = Folder()
-        form.Show()
-        form.OpenMap(IO.Path.Combine(Folder(), "sample.map"))
         Dim tree As TreeView = form.trvTags
         Dim leaf As TreeNode = tree.Nodes.Cast(Of TreeNode).First(Function(n) n.Text = "levels").Nodes(0).Nodes.Cast(Of TreeNode).First(Function(n) n.Text = "sample.scenario")
         Assert.Equal("scnr", magicMap.Library.GetClass(leaf.Tag))
@@ -64,8 +82,5 @@ Public Class MapTests
         Assert.Empty(tree.Nodes)
         Assert.Null(magicMap)
         Assert.NotNull(cxpe)
-        form.Close()
-        form.Dispose()
-        Environment.CurrentDirectory = current
     End Sub
 End Class

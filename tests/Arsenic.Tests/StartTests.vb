@@ -20,7 +20,9 @@ Public Class StartTests
                 IO.File.Delete("settings.xml")
             Next
         Finally
+            Dim folder As String = Environment.CurrentDirectory
             Environment.CurrentDirectory = keep
+            IO.Directory.Delete(folder, True)
         End Try
     End Sub
 End Class

@@ -8,26 +8,20 @@ Imports SlimDX
 ''' 6 x 6 square at z = 0.1 in its middle; placed objects are unit boxes standing on it.
 ''' </summary>
 Public Class ViewTests
-    Implements IDisposable
+    Inherits SampleMapForm
 
-    Private ReadOnly form As New frmMain, current As String = Environment.CurrentDirectory
     ''' <summary>A floor point away from the middle square and the objects.</summary>
     Private Shared ReadOnly Floor As New Vector3(5, -6, 0)
 
     Public Sub New()
-        Environment.CurrentDirectory = SampleMap.Folder()
-        form.Show()
-        form.OpenMap(IO.Path.Combine(SampleMap.Folder(), "sample.map"))
         Application.DoEvents()
         form.tmrRender.Stop() ' the tests draw each frame themselves
         Application.AddMessageFilter(KeyMessages)
     End Sub
 
-    Public Sub Dispose() Implements IDisposable.Dispose
+    Public Overrides Sub Dispose()
         Application.RemoveMessageFilter(KeyMessages)
-        form.Close()
-        form.Dispose()
-        Environment.CurrentDirectory = current
+        MyBase.Dispose()
     End Sub
 
 #Region "Helpers"
