@@ -104,10 +104,12 @@ Public Class CookieClient
     Private Sub CookieClient_DownloadProgressChanged(ByVal sender As Object, ByVal e As System.Net.DownloadProgressChangedEventArgs) Handles Me.DownloadProgressChanged
         ' Example: 2,097,152 bytes after 4 seconds gives 2048 KB / 4 = 512 KB/s. The Double result
         ' is rounded into an Integer.
-        kbs = e.BytesReceived / 1024 / (Now.TimeOfDay.TotalSeconds - dlStart.TotalSeconds)
+        Dim elapsed As Double = Now.TimeOfDay.TotalSeconds - dlStart.TotalSeconds
+        If elapsed < 0 Then elapsed += TimeSpan.FromDays(1).TotalSeconds
+        If elapsed > 0 Then kbs = CInt(Math.Min(e.BytesReceived / 1024 / elapsed, Integer.MaxValue))
         ' Example: 10,485,760 total bytes with 2,097,152 received leaves 8192 KB, which at 512
         ' KB/s is 16 seconds.
-        secondsleft = ((e.TotalBytesToReceive - e.BytesReceived) / 1024) / kbs
+        If kbs > 0 Then secondsleft = ((e.TotalBytesToReceive - e.BytesReceived) / 1024) / kbs
     End Sub
 
 End Class
