@@ -245,7 +245,7 @@ Module DirectX
             xMouse = New SlimDX.DirectInput.Mouse(xDirectInput)
             xMouse.SetCooperativeLevel(Viewport.Parent, SlimDX.DirectInput.CooperativeLevel.Nonexclusive Or SlimDX.DirectInput.CooperativeLevel.Foreground)
             xMouse.Acquire()
-        Catch ex As System.NullReferenceException
+        Catch ex As Exception
             MsgBox("DirectInput failed." & vbNewLine & ex.Message, MsgBoxStyle.Critical, "Fatal Error")
             Return False
         End Try
@@ -371,9 +371,14 @@ Module DirectX
     Private Sub DeviceReset()
         Try
             xDevice.Reset(New SlimDX.Direct3D9.PresentParameters() {presentParams})
+            Camera.Update = True
             lineDrawer.OnResetDevice()
             xFont.OnResetDevice()
             shaderEffect.OnResetDevice()
+            sosoEffect.OnResetDevice()
+            sglaEffect.OnResetDevice()
+            senvEffect.OnResetDevice()
+            swatEffect.OnResetDevice()
         Catch ex As SlimDX.Direct3D9.Direct3D9Exception
             isDeviceLost = True
         End Try
@@ -385,6 +390,10 @@ Module DirectX
             lineDrawer.OnLostDevice()
             xFont.OnLostDevice()
             shaderEffect.OnLostDevice()
+            sosoEffect.OnLostDevice()
+            sglaEffect.OnLostDevice()
+            senvEffect.OnLostDevice()
+            swatEffect.OnLostDevice()
         Catch ex As SlimDX.Direct3D9.Direct3D9Exception
             isDeviceLost = True
         End Try
@@ -421,9 +430,12 @@ Module DirectX
 
     'Occlusion Culling
     Public Function OcclusionCull() As Integer
-        ' OcclusionCull needs SetupOccluder to have run first, because it uses occlusionRender,
-        ' occlusionSurface and occlusionQuery.
+        ' The first call runs SetupOccluder, which makes the occlusionRender, occlusionSurface and
+        ' occlusionQuery used here.
         If Globals.SelectedScenario IsNot Nothing Then
+            If occlusionQuery Is Nothing Then
+                SetupOccluder()
+            End If
             ' The first pass draws every in-frustum BSP material and every scenario item, only to
             ' fill the depth buffer. The second pass repeats the drawing with a query around each
             ' object.
@@ -726,8 +738,11 @@ Module DirectX
                 Dim Screenshot As String = Application.StartupPath & "\Screenshots\" & Now.Month & "-" & Now.Day & "_" & Now.Hour & "-" & Now.Minute & "-" & Now.Second & ".jpg"
                 ' Replace collapses a doubled separator, for when StartupPath already ends in a
                 ' backslash. The console message shows the path without this replacement.
-                SlimDX.Direct3D9.Surface.ToFile(Buffer, Screenshot.Replace("\\", "\"), SlimDX.Direct3D9.ImageFileFormat.Jpg)
-                Buffer.Dispose()
+                Try
+                    SlimDX.Direct3D9.Surface.ToFile(Buffer, Screenshot.Replace("\\", "\"), SlimDX.Direct3D9.ImageFileFormat.Jpg)
+                Finally
+                    Buffer.Dispose()
+                End Try
                 ConsoleMessage("Screenshot saved to: " & Screenshot)
             End If
 
