@@ -206,7 +206,7 @@ Public Class HaloTag
     Public Shared Function FromTagFile(ByVal filename As String, ByVal index As TagIndex) As HaloTag
         ' The whole file is copied into memory and closed before parsing, so the file handle is
         ' not held while the tag is built.
-        Dim eReader As New EndianReader(New IO.FileStream(filename, IO.FileMode.Open), ByteOrder.BigEndian)
+        Dim eReader As New EndianReader(New IO.FileStream(filename, IO.FileMode.Open, IO.FileAccess.Read), ByteOrder.BigEndian)
         Dim tempArray() As Byte = eReader.ReadBytes(eReader.Length)
         eReader.Close()
 
@@ -347,6 +347,7 @@ Public Class HaloTag
         Dim tempDefinitions As List(Of TagDefinition) = MagicInterface.tagDefinitions(tempAttribute.FourCC)
         ' FileMode.Create overwrites an existing file.
         Dim eWriter As New EndianWriter(New IO.FileStream(filename, IO.FileMode.Create), ByteOrder.BigEndian)
+        Try
         ' The first 36 bytes are skipped. The reader never inspects them.
         eWriter.Position += 36
         eWriter.WriteFourCC(tempAttribute.FourCC)
@@ -371,6 +372,11 @@ Public Class HaloTag
         For i As Integer = 0 To complexFields.Count - 1
             WriteComplexValues(tempDefinitions(complexFields(i)), eWriter, Me)
         Next
+        Catch
+            eWriter.Close()
+            IO.File.Delete(filename)
+            Throw
+        End Try
         eWriter.Close()
     End Sub
 
