@@ -4,8 +4,10 @@
 ''' </summary>
 Public Class ItemCollection
     Private item As Obje
+    Private itemTag As Magic.Core.Tag
     Public Sub New(ByVal itmcTag As Magic.Core.Tag)
         AddHandler itmcTag.TagHasChanged, AddressOf Changed
+        itemTag = itmcTag
 
         Dim PermutationArray As Array = itmcTag("item permutations")
         Dim PermutationCount As Integer = PermutationArray.GetLength(0)
@@ -33,6 +35,10 @@ Public Class ItemCollection
         Return item.Intercept(eX, eY, pMatrix, Distance)
     End Function
     Sub Dispose()
+        If Not itemTag Is Nothing Then
+            RemoveHandler itemTag.TagHasChanged, AddressOf Changed
+            itemTag = Nothing
+        End If
         If Not item Is Nothing Then item.Dispose()
     End Sub
 End Class
