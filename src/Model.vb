@@ -91,6 +91,7 @@ Public Class Model
 #End Region
 
 #Region "Structure Data"
+        Dispose()
         Dim strcRegions As Array = modeTag("regions")
         Dim strcRegions_len As Int32 = strcRegions.GetLength(0)
         ReDim Regions(strcRegions_len - 1)
@@ -348,7 +349,7 @@ Public Class Model
                     Or tempTriangles(2) = tempTriangles(0) Then
                         'Do nothing, illegal triangle
                     Else
-                        If (tempTriangles(0) <> -1) Or (tempTriangles(1) <> -1) Or (tempTriangles(2) <> -1) Then
+                        If (tempTriangles(0) <> -1) And (tempTriangles(1) <> -1) And (tempTriangles(2) <> -1) Then
                             triList.AddRange(tempTriangles)
                         End If
                     End If
@@ -415,7 +416,7 @@ Public Class Model
                 ' reset. The vertex format must describe the same layout as PositionTexture, since
                 ' WriteRange copies the array as it is. Indices are 16-bit, matching the Int16
                 ' surface array.
-                lMesh = New Mesh(DirectX.xDevice, Surfaces.Length, Verts.Length, MeshFlags.Managed, VertexFormat.Position Or VertexFormat.Normal Or VertexFormat.Texture5)
+                lMesh = New Mesh(DirectX.xDevice, Surfaces.Length \ 3, Verts.Length, MeshFlags.Managed, VertexFormat.Position Or VertexFormat.Normal Or VertexFormat.Texture5)
 
                 'Write the verts
                 Dim vertData As DataStream = lMesh.LockVertexBuffer(LockFlags.None)
