@@ -5,8 +5,10 @@ Public Class Obje : Implements IRenderable
     Private objModel As Model
     Public name As String
     Private UnseenModel As Boolean = False
+    Private sourceTag As Magic.Core.Tag
     Public Sub New(ByVal objTag As Magic.Core.Tag)
         AddHandler objTag.TagHasChanged, AddressOf Changed
+        sourceTag = objTag
         Dim tagid = MagicInterface.magicMap.Library.IDByTag(objTag)
         Dim index = MagicInterface.magicMap.Library.IndexByID(tagid)
         name = MagicInterface.magicMap.Library.GetName(index)
@@ -29,7 +31,9 @@ Public Class Obje : Implements IRenderable
         Dim Model As Object = objTag("model")
         If name.Contains("scenery\emitters\") Then
             UnseenModel = True
+            Me.objModel = Nothing
         Else
+            UnseenModel = False
             Me.objModel = ReturnModel(Model)
         End If
     End Sub
@@ -59,6 +63,7 @@ Public Class Obje : Implements IRenderable
         End If
     End Sub
     Public Sub Dispose()
+        If Not sourceTag Is Nothing Then RemoveHandler sourceTag.TagHasChanged, AddressOf Changed
         If Not objModel Is Nothing Then objModel.Dispose()
     End Sub
 
