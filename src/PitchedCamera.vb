@@ -126,12 +126,15 @@ Public Class PitchedCamera
         If (pos.Length > 0) Then
             Positions = pos
             Rotations = rot
+            CurrentVector = 0
+            Interpolator = 0
+            Indices = New Integer() {0, 1, 2, 3}
         End If
     End Sub
 
     ''' <summary>
     ''' Needs Positions and Rotations with at least four entries each; the segment index and blend
-    ''' are not reset when a new path is set.
+    ''' restart when a new path is set.
     ''' </summary>
     Public Sub UpdateCamera()
         currentPosition = Vector3.CatmullRom(Positions(Indices(0)), Positions(Indices(1)), Positions(Indices(2)), Positions(Indices(3)), Interpolator)
@@ -145,12 +148,12 @@ Public Class PitchedCamera
             Else
                 CurrentVector = 0
             End If
-            ' Indices wrap by Length - 1, e.g. Length 5 and CurrentVector 3 give 3, 0, 1, 2.
+            ' Indices wrap by Length, e.g. Length 5 and CurrentVector 3 give 3, 4, 0, 1.
             For i As Integer = 0 To 3
-                If (CurrentVector + i < Positions.Length - 1) Then
+                If (CurrentVector + i < Positions.Length) Then
                     Indices(i) = CurrentVector + i
                 Else
-                    Indices(i) = CInt(CurrentVector + i - (Positions.Length - 1))
+                    Indices(i) = CInt(CurrentVector + i - Positions.Length)
                 End If
             Next
             Interpolator = 0
