@@ -9,6 +9,7 @@ Public Class Reporter
     ''' </summary>
     Public Shared Sub ReportBug(ByVal Summary As String, ByVal Detail As String)
         Dim wc As New CookieClient
+        Try
         Dim values As New Collections.Specialized.NameValueCollection
         values.Add("user_name", "BugReporter")
         values.Add("password", "YOUR_TRACKER_PASSWORD")
@@ -34,16 +35,22 @@ Public Class Reporter
         values.Add("notifyme", "0")
 
         'Add to tracker
-        wc.UploadValues("https://www.tracker.example/development/tracker/index.php?do=newtask&project=1", values)
-        'DAT LOGOUT THO
-        wc.DownloadData("https://www.tracker.example/development/tracker/index.php?do=authenticate&logout=1")
-        wc.Dispose()
+        Try
+            wc.UploadValues("https://www.tracker.example/development/tracker/index.php?do=newtask&project=1", values)
+        Finally
+            'DAT LOGOUT THO
+            wc.DownloadData("https://www.tracker.example/development/tracker/index.php?do=authenticate&logout=1")
+        End Try
+        Finally
+            wc.Dispose()
+        End Try
     End Sub
     ''' <summary>
     ''' Same steps and fields as ReportBug, except task_type is 2.
     ''' </summary>
     Public Shared Sub ReportFeature(ByVal Summary As String, ByVal Detail As String)
         Dim wc As New CookieClient
+        Try
         Dim values As New Collections.Specialized.NameValueCollection
         values.Add("user_name", "BugReporter")
         values.Add("password", "YOUR_TRACKER_PASSWORD")
@@ -67,9 +74,14 @@ Public Class Reporter
         values.Add("notifyme", "0")
 
         'Add to tracker
-        wc.UploadValues("https://www.tracker.example/development/tracker/index.php?do=newtask&project=1", values)
-        'DAT LOGOUT THO
-        wc.DownloadData("https://www.tracker.example/development/tracker/index.php?do=authenticate&logout=1")
-        wc.Dispose()
+        Try
+            wc.UploadValues("https://www.tracker.example/development/tracker/index.php?do=newtask&project=1", values)
+        Finally
+            'DAT LOGOUT THO
+            wc.DownloadData("https://www.tracker.example/development/tracker/index.php?do=authenticate&logout=1")
+        End Try
+        Finally
+            wc.Dispose()
+        End Try
     End Sub
 End Class
