@@ -234,8 +234,8 @@ Module Scripts
         BW.Write(BR.ReadBytes(32))  'Name
         BW.Write(BR.ReadInt16())    'MaxObjects
         BW.Write(BR.ReadInt16())    'Size
-        BW.Write(BR.ReadBytes(4))
         BW.Write(BR.ReadInt32())
+        BW.Write(BR.ReadBytes(4))
         BW.Write(BR.ReadInt16())
         ' MaxNum is read before the swap, so the loop count comes from the source byte order.
         Dim MaxNum As Short = BR.ReadInt16

@@ -87,13 +87,13 @@ Public Class TagFileTests
         Assert.Contains(nl & "(sleep title_one) " & nl, Scripts.ParseScript(Scripts.ad(0), scnr))
     End Sub
 
-    ''' <summary>Little-endian syntax data (every field reversed but the bytes at 36-39) swaps to the big-endian form.</summary>
+    ''' <summary>Little-endian syntax data (every field reversed but the bytes at 40-43) swaps to the big-endian form.</summary>
     <Fact>
     Public Sub SwapScriptsMakesBigEndian()
         SampleMap.Open(New TreeView)
         Dim scnr As Tag = SampleMap.MapTag("levels\sample\sample", "scnr")
         Dim big As Byte() = scnr("script syntax data").Data, little As Byte() = big.Clone, p = 32
-        Dim widths As New List(Of Integer) From {2, 2, 1, 1, 1, 1, 4, 2, 2, 2, 2, 4}
+        Dim widths As New List(Of Integer) From {2, 2, 4, 1, 1, 1, 1, 2, 2, 2, 2, 4}
         For i = 1 To (big.Length - 56) \ 20 : widths.AddRange({2, 2, 2, 2, 4, 4, 4}) : Next
         For Each n In widths : Array.Reverse(little, p, n) : p += n : Next
         scnr("script syntax data").Data = little
