@@ -70,6 +70,7 @@ Public Class SOUND_SCENERY_TAG
     <TagField("change colors", 44, TagFieldAttribute.FieldType.Block)> Public change_colors As List(Of CHANGE_COLORS_BLOCK)
     ' Predicted resources
     <TagField("predicted resources", 8, TagFieldAttribute.FieldType.Block)> Public predicted_resources As List(Of PREDICTED_RESOURCES_BLOCK)
+    <TagField("", 128, TagFieldAttribute.FieldType.Padding)> Public padding_5() As Byte
 
     ' Attachments
     Public Class ATTACHMENTS_BLOCK
