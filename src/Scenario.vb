@@ -163,6 +163,11 @@ Public Class Scenario
 	Sub Changed(ByVal Tag As Tag)
 		scnrTag = Tag
 		Dim Skies As Array = Tag("skies")
+		Me.skyModel = Nothing
+		FogDensity = 0
+		FogStart = 0
+		FogEnd = 0
+		FogColor = System.Drawing.Color.Empty
 
 		'=== add fog to the current model of interest. 
 		If Skies.GetLength(0) > 0 Then
@@ -594,7 +599,7 @@ Public Class Scenario
 						Dim actorPosition As New Vector3(currentBlock.GetValue(fieldindex, position)(0), currentBlock.GetValue(fieldindex, position)(1), currentBlock.GetValue(fieldindex, position)(2))
 						Dim actorRotation As New Vector3(currentBlock.GetValue(fieldindex, facing)(0), currentBlock.GetValue(fieldindex, facing)(1), currentBlock.GetValue(fieldindex, facing)(2))
 
-						Dim actorMatrix As Matrix = (Matrix.RotationYawPitchRoll(-actorRotation.Y, actorRotation.Z, actorRotation.X) * Matrix.Translation(actorPosition))
+						Dim actorMatrix As Matrix = (Matrix.RotationYawPitchRoll(actorRotation.Y, actorRotation.Z, actorRotation.X) * Matrix.Translation(actorPosition))
 						xDevice.SetTransform(TransformState.World, actorMatrix)
 						ReturnObject(CInt(palette.GetValue(palettePosition, 0))).Render(xDevice)
 				End Select
@@ -976,7 +981,7 @@ Public Class Scenario
 						Dim actorPosition As New Vector3(currentBlock.GetValue(fieldindex, position)(0), currentBlock.GetValue(fieldindex, position)(1), currentBlock.GetValue(fieldindex, position)(2))
 						Dim actorRotation As New Vector3(currentBlock.GetValue(fieldindex, facing)(0), currentBlock.GetValue(fieldindex, facing)(1), currentBlock.GetValue(fieldindex, facing)(2))
 
-						Dim actorMatrix As Matrix = Matrix.RotationYawPitchRoll(-actorRotation.Y, actorRotation.Z, actorRotation.X) * Matrix.Translation(actorPosition)
+						Dim actorMatrix As Matrix = Matrix.RotationYawPitchRoll(actorRotation.Y, actorRotation.Z, actorRotation.X) * Matrix.Translation(actorPosition)
 
 						If ReturnObject(CInt(palette.GetValue(palettePosition, 0))).Intercept(hitPoint.X, hitPoint.Y, actorMatrix, currentDistance) Then
 							If currentDistance < closestDistance Then

@@ -218,7 +218,7 @@ Public Class ViewTests
     ''' <summary>A turned object is picked where it is drawn: the pyramid's second part, turned up above its first.</summary>
     <Fact>
     Public Sub TurnedObjectIsPickedWhereItIsDrawn()
-        CType(SelectedScenario.scnrTag("bipeds"), Array).SetValue(New Single() {0, Math.PI / 2, 0}, 0, SelectedScenario.scnrTag.Xpe.FieldByName("bipeds")("rotation"))
+        CType(SelectedScenario.scnrTag("bipeds"), Array).SetValue(New Single() {0, -Math.PI / 2, 0}, 0, SelectedScenario.scnrTag.Xpe.FieldByName("bipeds")("rotation"))
         AimAt(New Vector3(-6.5, -4, 1.5))
         Click(Centre)
         Assert.Equal("bipeds", SelectedScenario.SelectedObject.blockName(0))
