@@ -181,8 +181,8 @@ Public Class ShaderChicago
 				xDevice.SetRenderState(Of Blend)(RenderState.DestinationBlendAlpha, Blend.Zero)
 			Case 1, 2 ' Multiply
 				xDevice.SetRenderState(Of BlendOperation)(RenderState.BlendOperation, BlendOperation.Add)
-				xDevice.SetRenderState(Of Blend)(RenderState.SourceBlend, Blend.SourceColor)
-				xDevice.SetRenderState(Of Blend)(RenderState.DestinationBlend, Blend.DestinationColor)
+				xDevice.SetRenderState(Of Blend)(RenderState.SourceBlend, Blend.DestinationColor)
+				xDevice.SetRenderState(Of Blend)(RenderState.DestinationBlend, Blend.Zero)
 			Case 3 ' Add
 				xDevice.SetRenderState(Of BlendOperation)(RenderState.BlendOperation, BlendOperation.Add)
 				xDevice.SetRenderState(Of Blend)(RenderState.SourceBlend, Blend.One)
