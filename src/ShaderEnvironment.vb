@@ -112,7 +112,7 @@ Public Class ShaderEnvironment
                                     SetDetail(1, 2)
                                 Case IShader.DetailFunctionEnum.Multiply
                                     Technique = senvEffect.GetTechnique("NormalMMDetailBlend")
-                                    SetDetail(1, 2)
+                                    SetDetail(1, 1)
                                 Case IShader.DetailFunctionEnum.Add2X
                                     Technique = senvEffect.GetTechnique("NormalMADetailBlend")
                                     SetDetail(1, 2)
@@ -222,9 +222,9 @@ Public Class ShaderEnvironment
         If iEnvironmentMap > -1 Then EnvironmentMap = New Bitmap(magicMap.Library(iEnvironmentMap)).Cube(0, False, 0) Else EnvironmentMap = defaultCube(2)
         If iBumpMap > -1 Then BumpMap = New Bitmap(magicMap.Library(iBumpMap)).Texture(0, False) Else BumpMap = default2d(3)
         If iGlowMap > -1 Then GlowMap = New Bitmap(magicMap.Library(iGlowMap)).Texture(0, False) Else GlowMap = default2d(0)
-        If iPrimaryDetail > -1 Then PrimaryDetail = New Bitmap(magicMap.Library(iPrimaryDetail)).Texture(0, False)
-        If iSecondaryDetail > -1 Then SecondaryDetail = New Bitmap(magicMap.Library(iSecondaryDetail)).Texture(0, False)
-        If iMicroDetail > -1 Then MicroDetail = New Bitmap(magicMap.Library(iMicroDetail)).Texture(0, False)
+        If iPrimaryDetail > -1 Then PrimaryDetail = New Bitmap(magicMap.Library(iPrimaryDetail)).Texture(0, False) Else PrimaryDetail = Nothing
+        If iSecondaryDetail > -1 Then SecondaryDetail = New Bitmap(magicMap.Library(iSecondaryDetail)).Texture(0, False) Else SecondaryDetail = Nothing
+        If iMicroDetail > -1 Then MicroDetail = New Bitmap(magicMap.Library(iMicroDetail)).Texture(0, False) Else MicroDetail = Nothing
         PrimaryScale = senvTag("primary detail map scale")
         SecondaryScale = senvTag("secondary detail map scale")
         MicroScale = senvTag("micro detail map scale")
@@ -272,7 +272,7 @@ Public Class ShaderEnvironment
                                     SetDetail(1, 2)
                                 Case IShader.DetailFunctionEnum.Multiply
                                     Technique = senvEffect.GetTechnique("NormalMMDetailBlend")
-                                    SetDetail(1, 2)
+                                    SetDetail(1, 1)
                                 Case IShader.DetailFunctionEnum.Add2X
                                     Technique = senvEffect.GetTechnique("NormalMADetailBlend")
                                     SetDetail(1, 2)
