@@ -8,11 +8,13 @@ Public Class ShaderModel : Implements IShader
     Private parallelBrightness, perpendicularBrightness As Single, sILower() As Single, sIUpper() As Single
     Private AnimationFunction As Int16, AnimationPeriod As Single
     Private flags As Int16
+    Private soso As Magic.Core.Tag
 
     Public Sub New(sosoTag As Magic.Core.Tag)
         ' The handler is attached before the fields are read, and Changed repeats every read
         ' below, so a new tag field must be added in both places.
         AddHandler sosoTag.TagHasChanged, AddressOf Changed
+        soso = sosoTag
         Dim BaseMap As Integer = sosoTag("base map"), MultiMap As Integer = sosoTag("multipurpose map")
         Dim DetailMap As Integer = sosoTag("detail map"), EnviromentMap As Integer = sosoTag("reflection cube map")
         ' Bit 0 of field 12 gives DetailAfterReflection; the whole word is also kept in flags for
@@ -58,6 +60,10 @@ Public Class ShaderModel : Implements IShader
         sILower = sosoTag("animation color lower bound") : sIUpper = sosoTag("animation color upper bound")
         AnimationFunction = sosoTag("animation function") : AnimationPeriod = sosoTag("animation period:seconds")
         flags = sosoTag(12)
+        Release(Base, default2d(0))
+        Release(Multi, default2d(0))
+        Release(Detail, default2d(2))
+        Release(Cube, defaultCube(2))
         If BaseMap > -1 Then
             Base = New Bitmap(magicMap.Library(BaseMap)).Texture(0, False)
         Else
@@ -109,8 +115,15 @@ Public Class ShaderModel : Implements IShader
 
     Public Sub Dispose()
         ' The Disposed checks let Dispose run more than once without disposing a texture twice.
-        If Base.Disposed = False Then Base.Dispose()
-        If Detail.Disposed = False Then Detail.Dispose()
+        RemoveHandler soso.TagHasChanged, AddressOf Changed
+        Release(Base, default2d(0))
+        Release(Multi, default2d(0))
+        Release(Detail, default2d(2))
+        Release(Cube, defaultCube(2))
+    End Sub
+
+    Private Sub Release(tex As SlimDX.Direct3D9.BaseTexture, fallback As SlimDX.Direct3D9.BaseTexture)
+        If tex IsNot Nothing AndAlso tex IsNot fallback AndAlso tex.Disposed = False Then tex.Dispose()
     End Sub
 
     Public Function BeginShader(tLightmap As SlimDX.Direct3D9.Texture) As Integer Implements IShader.BeginShader
