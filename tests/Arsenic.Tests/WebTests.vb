@@ -59,7 +59,7 @@ Public Class WebTests
         End Try
     End Sub
 
-    ''' <summary>Jobs 1 and 15: an older or the same version is no update; a newer one is shown, downloaded, and the old file moved to old\.</summary>
+    ''' <summary>Jobs 1 and 15: an older or the same version is no update; a newer one is shown, downloaded, and the old file moved to old\; a failed download puts it back.</summary>
     <Fact>
     Public Sub CheckUpdatesAgainstTheSite()
         Dim name = "arsenic-webtest.bin", here = Path.Combine(Application.StartupPath, name), old = Path.Combine(Application.StartupPath, "old")
@@ -87,6 +87,9 @@ Public Class WebTests
             Assert.Equal("Version: 9.9.9.9|Changes in 9.9.9.9" & vbLf, shown)
             Assert.Equal("new", File.ReadAllText(here))
             Assert.Equal("old", File.ReadAllText(Path.Combine(old, name)))
+            File.Delete(Path.Combine(site.Folder, name))
+            Assert.False(offer("9.9.9.9"))
+            Assert.Equal("new", File.ReadAllText(here))
         Finally
             answer.Dispose()
             File.Delete(here)
