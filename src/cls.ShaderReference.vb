@@ -19,9 +19,11 @@ Public Class ShaderMeter
     Public Sub Changed(sglaTag As Magic.Core.Tag)
         Dim hBase As Object = sglaTag("map")
         flags = sglaTag(12)
-        ' On -1, Base keeps the previous texture instead of being cleared.
+        ' On -1, Base is cleared so no base texture is drawn.
         If hBase > -1 Then
             Base = New Bitmap(magicMap.Library(hBase)).Texture(0, False)
+        Else
+            Base = Nothing
         End If
     End Sub
 
