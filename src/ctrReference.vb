@@ -13,16 +13,18 @@ Public Class ctrReference
     End Sub
 
     Private Sub txtBrowse_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtBrowse.Click
-        Dim dlgBrowseTags As New frmTag
-        Call MagicInterface.DisplayTreeDB(dlgBrowseTags.trvTags, files)
-        If (dlgBrowseTags.ShowDialog() = DialogResult.OK) Then
-            txtTag.Text = dlgBrowseTags.trvTags.SelectedNode.FullPath
-        End If
+        Using dlgBrowseTags As New frmTag
+            Call MagicInterface.DisplayTreeDB(dlgBrowseTags.trvTags, files)
+            If (dlgBrowseTags.ShowDialog() = DialogResult.OK) Then
+                txtTag.Text = dlgBrowseTags.trvTags.SelectedNode.FullPath
+            End If
+        End Using
     End Sub
 
     Private Sub txtOpen_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtOpen.Click
         Dim found As Boolean = False
         Dim unk(1) As String
+        If Path.GetExtension(txtTag.Text) = String.Empty Then Exit Sub
         unk(0) = txtTag.Text.Replace(Path.GetExtension(txtTag.Text), "")
         unk(1) = cxpe.FromExtension(Path.GetExtension(txtTag.Text).Replace(".", "")).FourCC
         Dim Index As Integer = magicMap.Library.IndexByName(unk(0), unk(1))

@@ -94,6 +94,8 @@ Public Class EditorTests
         Dim field As Integer = rock.Xpe.IndexByName("modifier shader")
         Dim editor As ctrTag = Open("scenery\rock\rock", "scen")
         Dim reference As ctrReference = Row(Of ctrReference)(editor, field)
+        reference.txtOpen.PerformClick() ' an empty reference opens nothing
+        Assert.Equal(1, form.tabManager.Documents.Length)
         Assert.Equal(-1, magicMap.Library.IndexByName("shaders\sample\moss", "senv"))
         Dim top As String() = Nothing
         Answer("moss.shader_environment", Sub(picker) top = picker.trvTags.Nodes.Cast(Of TreeNode)().Select(Function(n) n.Text).ToArray())
