@@ -403,6 +403,7 @@ Public Class ctrReflexive
     ''' </summary>
     Sub ReferenceChanged(sender As ctrReference)
         Dim BackSplit(1) As String
+        If IO.Path.GetExtension(sender.txtTag.Text) = String.Empty Then Exit Sub
         BackSplit(0) = sender.txtTag.Text.Replace(IO.Path.GetExtension(sender.txtTag.Text), "")
         BackSplit(1) = cxpe.FromExtension(IO.Path.GetExtension(sender.txtTag.Text).Replace(".", "")).FourCC
 
