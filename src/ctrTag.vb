@@ -73,7 +73,7 @@ Public Class ctrTag
                         nArray = DirectCast(nTag(vField.Children(i).Name), Array)
 
                     Else
-                        nArray = Xpe.DefaultValue(Xpe.FieldType.Reflexive, 0, vField.Children.Count)
+                        nArray = Xpe.DefaultValue(Xpe.FieldType.Reflexive, 0, vField.Children(i).Children.Count)
                     End If
 
                     Dim vValue As New ctrReflexive(nArray, vField.Children(i), nTag.Xpe.FourCC)
@@ -305,6 +305,7 @@ Public Class ctrTag
         Dim vTag(1) As String
         ' The extension picks the record type and the rest is the path. For example, "a\b.ext"
         ' gives path "a\b" and the type code cxpe.FromExtension returns for "ext".
+        If Path.GetExtension(sender.txtTag.Text) = String.Empty Then Exit Sub
         vTag(0) = sender.txtTag.Text.Replace(Path.GetExtension(sender.txtTag.Text), "")
         vTag(1) = cxpe.FromExtension(Path.GetExtension(sender.txtTag.Text).Replace(".", "")).FourCC
         ' The stored value is the library index returned for that path and type, the same index
