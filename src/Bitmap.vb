@@ -430,13 +430,13 @@ Public Class Bitmap
                     Case bitmFormat.BITM_FORMAT_DXT1, bitmFormat.BITM_FORMAT_DXT2AND3, bitmFormat.BITM_FORMAT_DXT4AND5
                         bmData = bmData
                     Case bitmFormat.BITM_FORMAT_A8, bitmFormat.BITM_FORMAT_Y8, bitmFormat.BITM_FORMAT_AY8
-                        bmData = Swizzle.w(bmData, Width, Height, -1, 8, Swizzle.SwizzleType.DeSwizzle)
+                        bmData = Swizzle.Reorder(bmData, Width, Height, -1, 8, Swizzle.SwizzleType.DeSwizzle)
                     Case bitmFormat.BITM_FORMAT_A8Y8, bitmFormat.BITM_FORMAT_R5G6B5, bitmFormat.BITM_FORMAT_A1R5G5B5, bitmFormat.BITM_FORMAT_A4R4G4B4
-                        bmData = Swizzle.w(bmData, Width, Height, -1, 16, Swizzle.SwizzleType.DeSwizzle)
+                        bmData = Swizzle.Reorder(bmData, Width, Height, -1, 16, Swizzle.SwizzleType.DeSwizzle)
                     Case bitmFormat.BITM_FORMAT_X8R8G8B8, bitmFormat.BITM_FORMAT_A8R8G8B8
-                        bmData = Swizzle.w(bmData, Width, Height, -1, 32, Swizzle.SwizzleType.DeSwizzle)
+                        bmData = Swizzle.Reorder(bmData, Width, Height, -1, 32, Swizzle.SwizzleType.DeSwizzle)
                     Case bitmFormat.BITM_FORMAT_P8, bitmFormat.BITM_FORMAT_A8_LIGHTMAP
-                        bmData = Swizzle.w(bmData, Width, Height, -1, 8, Swizzle.SwizzleType.DeSwizzle)
+                        bmData = Swizzle.Reorder(bmData, Width, Height, -1, 8, Swizzle.SwizzleType.DeSwizzle)
                 End Select
             End If
 
@@ -575,13 +575,13 @@ Public Class Bitmap
                         Case bitmFormat.BITM_FORMAT_DXT1, bitmFormat.BITM_FORMAT_DXT2AND3, bitmFormat.BITM_FORMAT_DXT4AND5
                             bmData = bmData
                         Case bitmFormat.BITM_FORMAT_A8, bitmFormat.BITM_FORMAT_Y8, bitmFormat.BITM_FORMAT_AY8
-                            bmData = Swizzle.w(bmData, Width, Height, -1, 8, Swizzle.SwizzleType.DeSwizzle)
+                            bmData = Swizzle.Reorder(bmData, Width, Height, -1, 8, Swizzle.SwizzleType.DeSwizzle)
                         Case bitmFormat.BITM_FORMAT_A8Y8, bitmFormat.BITM_FORMAT_R5G6B5, bitmFormat.BITM_FORMAT_A1R5G5B5, bitmFormat.BITM_FORMAT_A4R4G4B4
-                            bmData = Swizzle.w(bmData, Width, Height, -1, 16, Swizzle.SwizzleType.DeSwizzle)
+                            bmData = Swizzle.Reorder(bmData, Width, Height, -1, 16, Swizzle.SwizzleType.DeSwizzle)
                         Case bitmFormat.BITM_FORMAT_X8R8G8B8, bitmFormat.BITM_FORMAT_A8R8G8B8
-                            bmData = Swizzle.w(bmData, Width, Height, -1, 32, Swizzle.SwizzleType.DeSwizzle)
+                            bmData = Swizzle.Reorder(bmData, Width, Height, -1, 32, Swizzle.SwizzleType.DeSwizzle)
                         Case bitmFormat.BITM_FORMAT_P8, bitmFormat.BITM_FORMAT_A8_LIGHTMAP
-                            bmData = Swizzle.w(bmData, Width, Height, -1, 8, Swizzle.SwizzleType.DeSwizzle)
+                            bmData = Swizzle.Reorder(bmData, Width, Height, -1, 8, Swizzle.SwizzleType.DeSwizzle)
                     End Select
                     ' Copies back exactly the entry's original length into its slot, so
                     ' neighbouring entries keep their offsets.
@@ -632,13 +632,13 @@ Public Class Bitmap
                     Case bitmFormat.BITM_FORMAT_DXT1, bitmFormat.BITM_FORMAT_DXT2AND3, bitmFormat.BITM_FORMAT_DXT4AND5
                         bmData = bmData
                     Case bitmFormat.BITM_FORMAT_A8, bitmFormat.BITM_FORMAT_Y8, bitmFormat.BITM_FORMAT_AY8
-                        bmData = Swizzle.w(bmData, Width, Height, -1, 8, Swizzle.SwizzleType.DeSwizzle)
+                        bmData = Swizzle.Reorder(bmData, Width, Height, -1, 8, Swizzle.SwizzleType.DeSwizzle)
                     Case bitmFormat.BITM_FORMAT_A8Y8, bitmFormat.BITM_FORMAT_R5G6B5, bitmFormat.BITM_FORMAT_A1R5G5B5, bitmFormat.BITM_FORMAT_A4R4G4B4
-                        bmData = Swizzle.w(bmData, Width, Height, -1, 16, Swizzle.SwizzleType.DeSwizzle)
+                        bmData = Swizzle.Reorder(bmData, Width, Height, -1, 16, Swizzle.SwizzleType.DeSwizzle)
                     Case bitmFormat.BITM_FORMAT_X8R8G8B8, bitmFormat.BITM_FORMAT_A8R8G8B8
-                        bmData = Swizzle.w(bmData, Width, Height, -1, 32, Swizzle.SwizzleType.DeSwizzle)
+                        bmData = Swizzle.Reorder(bmData, Width, Height, -1, 32, Swizzle.SwizzleType.DeSwizzle)
                     Case bitmFormat.BITM_FORMAT_P8, bitmFormat.BITM_FORMAT_A8_LIGHTMAP
-                        bmData = Swizzle.w(bmData, Width, Height, -1, 8, Swizzle.SwizzleType.DeSwizzle)
+                        bmData = Swizzle.Reorder(bmData, Width, Height, -1, 8, Swizzle.SwizzleType.DeSwizzle)
                 End Select
             End If
 

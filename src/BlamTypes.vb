@@ -72,7 +72,7 @@ Public Module Swizzle
     ''' DeSwizzle reads swizzled offsets and writes linear ones; Swizzle does the reverse. Only
     ''' width x height pixels are moved, and bytes of temp that are never reached stay zero.
     ''' </summary>
-    Public Function w(ByVal bin() As Byte, ByVal width As Integer, ByVal height As Integer, ByVal depth As Integer, ByVal BitCount As Integer, ByVal Action As SwizzleType) As Byte()
+    Public Function Reorder(ByVal bin() As Byte, ByVal width As Integer, ByVal height As Integer, ByVal depth As Integer, ByVal BitCount As Integer, ByVal Action As SwizzleType) As Byte()
         Dim Swz As New SwizzleClass(width, height, depth),
         x As Integer,
         y As Integer
