@@ -166,7 +166,7 @@ Module Scripts
     End Structure
     Dim ScriptHeader As syntaxHeader
     Dim ScriptChunks() As syntaxStructure
-    Public ad() As scriptStructure  'Scripts
+    Public ScriptList() As scriptStructure  'Scripts
     Dim Globals() As scriptStructure
     Dim stringReader As IO.BinaryReader
 
@@ -187,16 +187,16 @@ Module Scripts
         Next
         Dim scripts3D As Array = scnrTag("scripts")
         Dim cnt As Integer = scripts3D.GetLength(0)
-        ReDim ad(cnt - 1)
+        ReDim ScriptList(cnt - 1)
         For i = 0 To cnt - 1
-            ad(i) = New scriptStructure
-            ad(i).Name = CStr(scripts3D.GetValue(i, 0)).Trim(Chr(0))
-            ad(i).ScriptType = scripts3D.GetValue(i, 1)
-            ad(i).ReturnType = scripts3D.GetValue(i, 2)
+            ScriptList(i) = New scriptStructure
+            ScriptList(i).Name = CStr(scripts3D.GetValue(i, 0)).Trim(Chr(0))
+            ScriptList(i).ScriptType = scripts3D.GetValue(i, 1)
+            ScriptList(i).ReturnType = scripts3D.GetValue(i, 2)
             ' The node field's low 16 bits give the chunk slot and its high 16 bits the expected
             ' ExpressionIndex, the same packing as Sibling.
-            ad(i).NodeIndex = BitConverter.ToInt16(BitConverter.GetBytes(scripts3D.GetValue(i, 3)), 0)
-            ad(i).NodePointer = BitConverter.ToInt16(BitConverter.GetBytes(scripts3D.GetValue(i, 3)), 2)
+            ScriptList(i).NodeIndex = BitConverter.ToInt16(BitConverter.GetBytes(scripts3D.GetValue(i, 3)), 0)
+            ScriptList(i).NodePointer = BitConverter.ToInt16(BitConverter.GetBytes(scripts3D.GetValue(i, 3)), 2)
         Next
         Dim Globals3D As Array = scnrTag("globals")
         Dim cnt2 As Integer = Globals3D.GetLength(0)
@@ -212,7 +212,7 @@ Module Scripts
         Next
 
         For i = 0 To cnt - 1
-            ParseScript(ad(i), scnrTag)
+            ParseScript(ScriptList(i), scnrTag)
         Next
 
         For i = 0 To cnt2 - 1
@@ -353,8 +353,8 @@ Module Scripts
                         scriptText &= Chr(34)
                     Case ScriptValueType.script 'script
                         ' The script index is the low 16 bits of the value and must fall within
-                        ' ad, so ad has to be filled before parsing.
-                        scriptText &= ad(BitConverter.ToInt16(scriptChunk.Value, 0)).Name
+                        ' ScriptList, so ScriptList has to be filled before parsing.
+                        scriptText &= ScriptList(BitConverter.ToInt16(scriptChunk.Value, 0)).Name
                     Case ScriptValueType.object_list, ScriptValueType.object, ScriptValueType.unit, ScriptValueType.vehicle, ScriptValueType.object_name, ScriptValueType.unit_name, ScriptValueType.vehicle_name 'object/object_list
                         ' An index below 0 prints none; otherwise the name comes from column 0 of
                         ' the object names block.

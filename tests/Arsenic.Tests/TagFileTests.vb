@@ -77,14 +77,14 @@ Public Class TagFileTests
         SampleMap.Open(New TreeView)
         Dim scnr As Tag = SampleMap.MapTag("levels\sample\sample", "scnr"), nl = Environment.NewLine
         Scripts.LoadScripts(scnr)
-        Assert.Equal("(script startup intro " & nl & "(begin " & nl & "(sleep 30) " & nl & "(ai_place enc_alpha/squad_a) " & nl & "(hud_set_help_text msg_welcome)))", Scripts.ParseScript(Scripts.ad(0), scnr))
-        Assert.Equal("(script continuous watch " & nl & "(print ""hello"" player_count))", Scripts.ParseScript(Scripts.ad(1), scnr))
+        Assert.Equal("(script startup intro " & nl & "(begin " & nl & "(sleep 30) " & nl & "(ai_place enc_alpha/squad_a) " & nl & "(hud_set_help_text msg_welcome)))", Scripts.ParseScript(Scripts.ScriptList(0), scnr))
+        Assert.Equal("(script continuous watch " & nl & "(print ""hello"" player_count))", Scripts.ParseScript(Scripts.ScriptList(1), scnr))
         Dim titles As Array = scnr.Xpe.FieldByName("cutscene titles").AddBlock(scnr("cutscene titles"), -1)
         titles.SetValue("title_one", 0, 1) : scnr("cutscene titles") = titles
         Dim data As Byte() = scnr("script syntax data").Data
         data(141) = 14 : data(155) = 0 ' node 4: the short 30 becomes cutscene title 0
         Scripts.LoadScripts(scnr)
-        Assert.Contains(nl & "(sleep title_one) " & nl, Scripts.ParseScript(Scripts.ad(0), scnr))
+        Assert.Contains(nl & "(sleep title_one) " & nl, Scripts.ParseScript(Scripts.ScriptList(0), scnr))
     End Sub
 
     ''' <summary>Little-endian syntax data (every field reversed but the bytes at 40-43) swaps to the big-endian form.</summary>
