@@ -8,13 +8,13 @@ Public Class ShaderModel : Implements IShader
     Private parallelBrightness, perpendicularBrightness As Single, sILower() As Single, sIUpper() As Single
     Private AnimationFunction As Int16, AnimationPeriod As Single
     Private flags As Int16
-    Private soso As Magic.Core.Tag
+    Private shaderTag As Magic.Core.Tag
 
     Public Sub New(sosoTag As Magic.Core.Tag)
         ' The handler is attached before the fields are read, and Changed repeats every read
         ' below, so a new tag field must be added in both places.
         AddHandler sosoTag.TagHasChanged, AddressOf Changed
-        soso = sosoTag
+        shaderTag = sosoTag
         Dim BaseMap As Integer = sosoTag("base map"), MultiMap As Integer = sosoTag("multipurpose map")
         Dim DetailMap As Integer = sosoTag("detail map"), EnviromentMap As Integer = sosoTag("reflection cube map")
         ' Bit 0 of field 12 gives DetailAfterReflection; the whole word is also kept in flags for
@@ -115,7 +115,7 @@ Public Class ShaderModel : Implements IShader
 
     Public Sub Dispose()
         ' The Disposed checks let Dispose run more than once without disposing a texture twice.
-        RemoveHandler soso.TagHasChanged, AddressOf Changed
+        RemoveHandler shaderTag.TagHasChanged, AddressOf Changed
         Release(Base, default2d(0))
         Release(Multi, default2d(0))
         Release(Detail, default2d(2))
