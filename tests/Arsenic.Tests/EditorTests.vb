@@ -1,5 +1,5 @@
 ''' <summary>
-''' Jobs 3, 4, 5 and 12 on the sample map through the main form: tags opened in tabs and edited through their rows, a model previewed from the tree.
+''' On the sample map through the main form: tags opened in tabs and edited through their rows, a model previewed from the tree.
 ''' Text is typed by setting a row's box, which reports it as the user's (UserDidIt is set once the row is filled).
 ''' </summary>
 Public Class EditorTests
@@ -16,7 +16,7 @@ Public Class EditorTests
         Return parent.Controls.OfType(Of T)().First(Function(c) CInt(c.Tag) = index)
     End Function
 
-    ''' <summary>Job 3: number and vector edits reach the tag, raise TagHasChanged, and are still shown when the tab is opened again.</summary>
+    ''' <summary>Number and vector edits reach the tag, raise TagHasChanged, and are still shown when the tab is opened again.</summary>
     <Fact>
     Public Sub FieldEditReachesTheTagAndItsListeners()
         Dim tag As Tag = SampleMap.MapTag("shaders\sample\ground", "senv")
@@ -44,7 +44,7 @@ Public Class EditorTests
         Assert.Empty(form.tabManager.TabPages)
     End Sub
 
-    ''' <summary>Job 4: rows added, edited, copied, pasted and deleted change the tag's block, nested blocks too; a block collapses.</summary>
+    ''' <summary>Rows added, edited, copied, pasted and deleted change the tag's block, nested blocks too; a block collapses.</summary>
     <Fact>
     Public Sub BlockRowsChangeTheTagsArray()
         Dim scnr As Tag = SampleMap.MapTag("levels\sample\sample", "scnr")
@@ -87,7 +87,7 @@ Public Class EditorTests
         Assert.InRange(flags.Height, height, height + 8)
     End Sub
 
-    ''' <summary>Job 5: a tag picked in frmTag (listed in NodeSorter's order) is imported from the tags folder, stored as its library index and opens in its own tab, once; so does a reference read from the tag.</summary>
+    ''' <summary>A tag picked in frmTag (listed in NodeSorter's order) is imported from the tags folder, stored as its library index and opens in its own tab, once; so does a reference read from the tag.</summary>
     <Fact>
     Public Sub PickedReferenceIsStoredAndOpensInItsTab()
         Dim rock As Tag = SampleMap.MapTag("scenery\rock\rock", "scen")
@@ -116,7 +116,7 @@ Public Class EditorTests
         Assert.Equal("box.gbxmodel", form.tabManager.SelectedTab.Text)
     End Sub
 
-    ''' <summary>Job 12: a model chosen in the tree becomes the previewed model, which the next frame draws; other tags leave it.</summary>
+    ''' <summary>A model chosen in the tree becomes the previewed model, which the next frame draws; other tags leave it.</summary>
     <Fact>
     Public Sub ModelChosenInTheTreeIsPreviewed()
         Dim folder As TreeNode = form.trvTags.Nodes.Cast(Of TreeNode)().First(Function(n) n.Text = "objects").Nodes.Cast(Of TreeNode)().First(Function(n) n.Text = "box")

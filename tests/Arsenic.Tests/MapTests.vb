@@ -70,7 +70,7 @@ End Class
 Public Class MapTests
     Inherits SampleMapForm
 
-    ''' <summary>Job 2: the map opened in the main form shows its tags in the tree by folder, with extensions; Close Map empties the tree and releases the map.</summary>
+    ''' <summary>The map opened in the main form shows its tags in the tree by folder, with extensions; Close Map empties the tree and releases the map.</summary>
     <Fact>
     Public Sub OpenMapShowsTagsByFolderAndCloses()
         Dim tree As TreeView = form.trvTags

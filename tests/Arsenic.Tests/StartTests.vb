@@ -1,7 +1,7 @@
 <Assembly: CollectionBehavior(DisableTestParallelization:=True)>
 
 Public Class StartTests
-    ''' <summary>Job 1: the update check finds no site and lets the start go on; the main form takes settings.xml from the current folder, or defaults without it, and closes cleanly.</summary>
+    ''' <summary>The update check finds no site and lets the start go on; the main form takes settings.xml from the current folder, or defaults without it, and closes cleanly.</summary>
     <Fact>
     Public Sub ProgramStartsWithItsSettingsAndCloses()
         Assert.False(Update.CheckUpdates())
@@ -28,7 +28,7 @@ Public Class StartTests
 End Class
 
 Public Class AboutTests
-    ''' <summary>Job 14: the About box shows the program's title, version, company and copyright, and its text.</summary>
+    ''' <summary>The About box shows the program's title, version, company and copyright, and its text.</summary>
     <Fact>
     Public Sub AboutBoxShowsTheAssemblyInformation()
         Using about As New frmAbout

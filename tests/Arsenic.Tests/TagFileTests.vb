@@ -1,4 +1,4 @@
-''' <summary>Jobs 17-19: tag files, scenario scripts and bitmaps.</summary>
+''' <summary>Tag files, scenario scripts and bitmaps.</summary>
 Public Class TagFileTests
     Private Shared ReadOnly Root As String = IO.Path.Combine(IO.Path.GetTempPath(), "arsenic-tagfiles")
 
@@ -71,7 +71,7 @@ Public Class TagFileTests
         Assert.Null(New TagIndex().GetDependencyTag("refs\missing", "bitm"))
     End Sub
 
-    ''' <summary>Job 18: the sample scenario's scripts decompile to their source.</summary>
+    ''' <summary>The sample scenario's scripts decompile to their source.</summary>
     <Fact>
     Public Sub SampleScriptsDecompile()
         SampleMap.Open(New TreeView)
@@ -101,7 +101,7 @@ Public Class TagFileTests
         Assert.Equal(big, scnr("script syntax data").Data)
     End Sub
 
-    ''' <summary>Job 19: the swizzled entry of the sample bitmap gives a texture of, and unswizzles in place to, the plain gradient.</summary>
+    ''' <summary>The swizzled entry of the sample bitmap gives a texture of, and unswizzles in place to, the plain gradient.</summary>
     <Fact>
     Public Sub SwizzledBitmapUnswizzles()
         SampleMap.Open(New TreeView)

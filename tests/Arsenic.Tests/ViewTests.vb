@@ -3,7 +3,7 @@ Imports System.Runtime.InteropServices
 Imports SlimDX
 
 ''' <summary>
-''' Jobs 6 to 11 on the sample map, through frmMain's viewport and menus, Scenario and DirectX, and
+''' On the sample map, through frmMain's viewport and menus, Scenario and DirectX, and
 ''' the camera and picking they rest on. The sample BSP "sample_a" is a 20 x 20 floor at z = 0 with a
 ''' 6 x 6 square at z = 0.1 in its middle; placed objects are unit boxes standing on it.
 ''' </summary>
@@ -142,8 +142,8 @@ Public Class ViewTests
     End Sub
 #End Region
 
-#Region "Job 6 and the camera"
-    ''' <summary>Job 6: View > BSP moves the camera to that BSP's centre, and the next frame looks from there.</summary>
+#Region "The camera"
+    ''' <summary>View > BSP moves the camera to that BSP's centre, and the next frame looks from there.</summary>
     <Fact>
     Public Sub BspMenuMovesTheCameraToThatBsp()
         Aim(New Vector3(0, -10, 10), Vector3.Zero)
@@ -204,8 +204,8 @@ Public Class ViewTests
     End Sub
 #End Region
 
-#Region "Jobs 7 and 8: pick, drag, nudge, copy and delete"
-    ''' <summary>Job 7: a click selects the object under the pixel.</summary>
+#Region "Pick, drag, nudge, copy and delete"
+    ''' <summary>A click selects the object under the pixel.</summary>
     <Fact>
     Public Sub ClickSelectsTheObjectUnderThePixel()
         AimAt(New Vector3(-8, -4, 0.5))
@@ -224,7 +224,7 @@ Public Class ViewTests
         Assert.Equal("bipeds", SelectedScenario.SelectedObject.blockName(0))
     End Sub
 
-    ''' <summary>Job 7: dragging the selection moves it to the BSP point under the cursor.</summary>
+    ''' <summary>Dragging the selection moves it to the BSP point under the cursor.</summary>
     <Fact>
     Public Sub DragMovesTheObjectOntoTheBsp()
         AimAt(New Vector3(-8, -4, 0.5))
@@ -234,7 +234,7 @@ Public Class ViewTests
         Near(Floor, Cell("scenery", 0, "position"))
     End Sub
 
-    ''' <summary>Job 7: after a click on the view, each arrow, from its first press, and PageUp nudge by the step (0.1); numpad + makes the step 0.11.</summary>
+    ''' <summary>After a click on the view, each arrow, from its first press, and PageUp nudge by the step (0.1); numpad + makes the step 0.11.</summary>
     <Fact>
     Public Sub NudgeKeysMoveTheObjectByTheStep()
         AimAt(New Vector3(-8, -4, 0.5))
@@ -253,7 +253,7 @@ Public Class ViewTests
         Near(New Vector3(-8, -4, -0.01), Cell("scenery", 0, "position"))
     End Sub
 
-    ''' <summary>Job 8: Insert appends a copy of the selected row; Delete removes it and clears the selection.</summary>
+    ''' <summary>Insert appends a copy of the selected row; Delete removes it and clears the selection.</summary>
     <Fact>
     Public Sub InsertAndDeleteCopyAndDeleteTheSelectedRow()
         AimAt(New Vector3(-8, -4, 0.5))
@@ -268,7 +268,7 @@ Public Class ViewTests
         Assert.False(SelectedScenario.ObjectSelected)
     End Sub
 
-    ''' <summary>Job 8 from the menu, on an AI move position nested in encounters and squads.</summary>
+    ''' <summary>From the menu, on an AI move position nested in encounters and squads.</summary>
     <Fact>
     Public Sub MenuCopiesAndDeletesANestedAiPoint()
         AimAt(New Vector3(2, -2, 0))
@@ -283,8 +283,8 @@ Public Class ViewTests
     End Sub
 #End Region
 
-#Region "Jobs 9 to 11: context menu, drop, screenshot"
-    ''' <summary>Job 9: red and blue spawns and a teleporter pair (the next pair number, the exit 0.5 higher) are added where clicked.</summary>
+#Region "Context menu, drop, screenshot"
+    ''' <summary>Red and blue spawns and a teleporter pair (the next pair number, the exit 0.5 higher) are added where clicked.</summary>
     <Fact>
     Public Sub MenuAddsSpawnsAndATeleporterPairWhereClicked()
         Aim(New Vector3(5, -9, 4), Floor)
@@ -301,7 +301,7 @@ Public Class ViewTests
         Next
     End Sub
 
-    ''' <summary>Job 9: Add Object places a tag from the tags folder; Change Object re-points a light fixture; Swap Shader sets the shader of the surface under the cursor.</summary>
+    ''' <summary>Add Object places a tag from the tags folder; Change Object re-points a light fixture; Swap Shader sets the shader of the surface under the cursor.</summary>
     <Fact>
     Public Sub MenuAddsAndChangesObjectsAndSwapsTheShader()
         Aim(New Vector3(5, -9, 4), Floor)
@@ -333,7 +333,7 @@ Public Class ViewTests
         Assert.IsType(Of ShaderGlass)(SelectedScenario.BSPS(0).Lightmaps(0).Materials(0).Shader)
     End Sub
 
-    ''' <summary>Job 10: a light fixture dragged from the tree is placed where it is dropped, through its palette row.</summary>
+    ''' <summary>A light fixture dragged from the tree is placed where it is dropped, through its palette row.</summary>
     <Fact>
     Public Sub DroppedTagIsPlacedWhereDropped()
         Aim(New Vector3(5, -9, 4), Floor)
@@ -345,7 +345,7 @@ Public Class ViewTests
         Near(Floor, Cell("light fixtures", rows, "position"))
     End Sub
 
-    ''' <summary>Job 11: Home saves an image of the view's size under Screenshots.</summary>
+    ''' <summary>Home saves an image of the view's size under Screenshots.</summary>
     <Fact>
     Public Sub HomeWritesAScreenshot()
         Dim folder As String = IO.Path.Combine(Application.StartupPath, "Screenshots")

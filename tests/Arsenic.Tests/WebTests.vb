@@ -32,7 +32,7 @@ Public Class WebTests
         Me.site = site
     End Sub
 
-    ''' <summary>Job 13: Save writes settings.xml and relists the tag files; Cancel brings back the saved settings.</summary>
+    ''' <summary>Save writes settings.xml and relists the tag files; Cancel brings back the saved settings.</summary>
     <Fact>
     Public Sub SettingsSaveAndCancel()
         Dim keep = {appSettings, files, Environment.CurrentDirectory}
@@ -59,7 +59,7 @@ Public Class WebTests
         End Try
     End Sub
 
-    ''' <summary>Jobs 1 and 15: an older or the same version is no update; a newer one is shown, downloaded, and the old file moved to old\; a failed download puts it back.</summary>
+    ''' <summary>An older or the same version is no update; a newer one is shown, downloaded, and the old file moved to old\; a failed download puts it back.</summary>
     <Fact>
     Public Sub CheckUpdatesAgainstTheSite()
         Dim name = "arsenic-webtest.bin", here = Path.Combine(Application.StartupPath, name), old = Path.Combine(Application.StartupPath, "old")
@@ -97,7 +97,7 @@ Public Class WebTests
         End Try
     End Sub
 
-    ''' <summary>Job 16: a bug and a feature report reach the tracker's file through the session cookie.</summary>
+    ''' <summary>A bug and a feature report reach the tracker's file through the session cookie.</summary>
     <Fact>
     Public Sub ReportsReachTheTracker()
         Reporter.ReportBug("Crash on open", "Open a map." & vbCrLf & "It crashes.")
@@ -107,7 +107,7 @@ Public Class WebTests
                      File.ReadAllLines(site.Server.TasksFile))
     End Sub
 
-    ''' <summary>Job 20: the background download fills its temp file and reports speed and time left on the way.</summary>
+    ''' <summary>The background download fills its temp file and reports speed and time left on the way.</summary>
     <Fact>
     Public Sub BackgroundDownloadReportsSpeedAndTimeLeft()
         Dim data(8 * 1024 * 1024 - 1) As Byte
