@@ -1,6 +1,5 @@
 ''' <summary>
-''' The main window: the map's tag tree, the tag tabs and the 3-D view, with the menus that start
-''' each job.
+''' The main window: the map's tag tree, the tag tabs and the 3-D view, with the program's menus.
 ''' </summary>
 Public Class frmMain
 
