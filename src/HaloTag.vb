@@ -348,30 +348,30 @@ Public Class HaloTag
         ' FileMode.Create overwrites an existing file.
         Dim eWriter As New EndianWriter(New IO.FileStream(filename, IO.FileMode.Create), ByteOrder.BigEndian)
         Try
-        ' The first 36 bytes are skipped. The reader never inspects them.
-        eWriter.Position += 36
-        eWriter.WriteFourCC(tempAttribute.FourCC)
-        ' Offsets 40 to 63: 0, the header length 64, 0, 0, then the version, 255, and a constant.
-        ' This must stay in step with the reader's Position = 64.
-        eWriter.Write(0)
-        eWriter.Write(64)
-        eWriter.Write(0)
-        eWriter.Write(0)
-        eWriter.Write(tempAttribute.Version)
-        eWriter.Write(CType(255, Short))
-        eWriter.Write(1651269997)
-        ' Same two-pass order as FromTagFile, so that a saved file reads back field for field.
-        Dim complexFields As New List(Of Integer)
-        For i As Integer = 0 To tempDefinitions.Count - 1
-            Dim tempBool As Boolean = False
-            WriteHeaderValues(tempDefinitions(i), eWriter, Me, tempBool)
-            If tempBool Then
-                complexFields.Add(i)
-            End If
-        Next
-        For i As Integer = 0 To complexFields.Count - 1
-            WriteComplexValues(tempDefinitions(complexFields(i)), eWriter, Me)
-        Next
+            ' The first 36 bytes are skipped. The reader never inspects them.
+            eWriter.Position += 36
+            eWriter.WriteFourCC(tempAttribute.FourCC)
+            ' Offsets 40 to 63: 0, the header length 64, 0, 0, then the version, 255, and a constant.
+            ' This must stay in step with the reader's Position = 64.
+            eWriter.Write(0)
+            eWriter.Write(64)
+            eWriter.Write(0)
+            eWriter.Write(0)
+            eWriter.Write(tempAttribute.Version)
+            eWriter.Write(CType(255, Short))
+            eWriter.Write(1651269997)
+            ' Same two-pass order as FromTagFile, so that a saved file reads back field for field.
+            Dim complexFields As New List(Of Integer)
+            For i As Integer = 0 To tempDefinitions.Count - 1
+                Dim tempBool As Boolean = False
+                WriteHeaderValues(tempDefinitions(i), eWriter, Me, tempBool)
+                If tempBool Then
+                    complexFields.Add(i)
+                End If
+            Next
+            For i As Integer = 0 To complexFields.Count - 1
+                WriteComplexValues(tempDefinitions(complexFields(i)), eWriter, Me)
+            Next
         Catch
             eWriter.Close()
             IO.File.Delete(filename)
