@@ -10,37 +10,37 @@ Public Class Reporter
     Public Shared Sub ReportBug(ByVal Summary As String, ByVal Detail As String)
         Dim wc As New CookieClient
         Try
-        Dim values As New Collections.Specialized.NameValueCollection
-        values.Add("user_name", "BugReporter")
-        values.Add("password", "YOUR_TRACKER_PASSWORD")
-        values.Add("remember_login", "checked")
-        values.Add("return_to", "/development/tracker/")
-        wc.UploadValues("https://www.tracker.example/development/tracker/?do=authenticate", values)
+            Dim values As New Collections.Specialized.NameValueCollection
+            values.Add("user_name", "BugReporter")
+            values.Add("password", "YOUR_TRACKER_PASSWORD")
+            values.Add("remember_login", "checked")
+            values.Add("return_to", "/development/tracker/")
+            wc.UploadValues("https://www.tracker.example/development/tracker/?do=authenticate", values)
 
-        ' The same collection is reused, and Clear keeps the login fields out of the task post.
-        values.Clear()
-        values.Add("item_summary", Summary)
-        ' This is the only field that differs from ReportFeature, which sends 2.
-        values.Add("task_type", "1")
-        values.Add("detailed_desc", Detail)
-        values.Add("product_category", "1")
-        values.Add("item_status", "1")
-        values.Add("operating_system", "2")
-        values.Add("task_severity", "2")
-        values.Add("task_priority", "2")
-        values.Add("product_version", "1")
-        values.Add("closedby_version", "0")
-        values.Add("action", "newtask.newtask")
-        values.Add("project_id", "2")
-        values.Add("notifyme", "0")
+            ' The same collection is reused, and Clear keeps the login fields out of the task post.
+            values.Clear()
+            values.Add("item_summary", Summary)
+            ' This is the only field that differs from ReportFeature, which sends 2.
+            values.Add("task_type", "1")
+            values.Add("detailed_desc", Detail)
+            values.Add("product_category", "1")
+            values.Add("item_status", "1")
+            values.Add("operating_system", "2")
+            values.Add("task_severity", "2")
+            values.Add("task_priority", "2")
+            values.Add("product_version", "1")
+            values.Add("closedby_version", "0")
+            values.Add("action", "newtask.newtask")
+            values.Add("project_id", "2")
+            values.Add("notifyme", "0")
 
-        'Add to tracker
-        Try
-            wc.UploadValues("https://www.tracker.example/development/tracker/index.php?do=newtask&project=1", values)
-        Finally
-            'DAT LOGOUT THO
-            wc.DownloadData("https://www.tracker.example/development/tracker/index.php?do=authenticate&logout=1")
-        End Try
+            'Add to tracker
+            Try
+                wc.UploadValues("https://www.tracker.example/development/tracker/index.php?do=newtask&project=1", values)
+            Finally
+                'DAT LOGOUT THO
+                wc.DownloadData("https://www.tracker.example/development/tracker/index.php?do=authenticate&logout=1")
+            End Try
         Finally
             wc.Dispose()
         End Try
@@ -51,35 +51,35 @@ Public Class Reporter
     Public Shared Sub ReportFeature(ByVal Summary As String, ByVal Detail As String)
         Dim wc As New CookieClient
         Try
-        Dim values As New Collections.Specialized.NameValueCollection
-        values.Add("user_name", "BugReporter")
-        values.Add("password", "YOUR_TRACKER_PASSWORD")
-        values.Add("remember_login", "checked")
-        values.Add("return_to", "/development/tracker/")
-        wc.UploadValues("https://www.tracker.example/development/tracker/?do=authenticate", values)
+            Dim values As New Collections.Specialized.NameValueCollection
+            values.Add("user_name", "BugReporter")
+            values.Add("password", "YOUR_TRACKER_PASSWORD")
+            values.Add("remember_login", "checked")
+            values.Add("return_to", "/development/tracker/")
+            wc.UploadValues("https://www.tracker.example/development/tracker/?do=authenticate", values)
 
-        values.Clear()
-        values.Add("item_summary", Summary)
-        values.Add("task_type", "2")
-        values.Add("detailed_desc", Detail)
-        values.Add("product_category", "1")
-        values.Add("item_status", "1")
-        values.Add("operating_system", "2")
-        values.Add("task_severity", "2")
-        values.Add("task_priority", "2")
-        values.Add("product_version", "1")
-        values.Add("closedby_version", "0")
-        values.Add("action", "newtask.newtask")
-        values.Add("project_id", "2")
-        values.Add("notifyme", "0")
+            values.Clear()
+            values.Add("item_summary", Summary)
+            values.Add("task_type", "2")
+            values.Add("detailed_desc", Detail)
+            values.Add("product_category", "1")
+            values.Add("item_status", "1")
+            values.Add("operating_system", "2")
+            values.Add("task_severity", "2")
+            values.Add("task_priority", "2")
+            values.Add("product_version", "1")
+            values.Add("closedby_version", "0")
+            values.Add("action", "newtask.newtask")
+            values.Add("project_id", "2")
+            values.Add("notifyme", "0")
 
-        'Add to tracker
-        Try
-            wc.UploadValues("https://www.tracker.example/development/tracker/index.php?do=newtask&project=1", values)
-        Finally
-            'DAT LOGOUT THO
-            wc.DownloadData("https://www.tracker.example/development/tracker/index.php?do=authenticate&logout=1")
-        End Try
+            'Add to tracker
+            Try
+                wc.UploadValues("https://www.tracker.example/development/tracker/index.php?do=newtask&project=1", values)
+            Finally
+                'DAT LOGOUT THO
+                wc.DownloadData("https://www.tracker.example/development/tracker/index.php?do=authenticate&logout=1")
+            End Try
         Finally
             wc.Dispose()
         End Try
