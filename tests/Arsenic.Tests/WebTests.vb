@@ -14,8 +14,6 @@ Public Class WebSite
         Loop
         Server = New WebStandIn.Server(Folder, Path.Combine(dir, "stubs/WebStandIn/bin/tracker.pfx"), Path.Combine(Folder, "tasks.txt"))
         Server.Start()
-        ' CheckUpdates leaves its update.txt response open, holding a connection per call.
-        Net.ServicePointManager.FindServicePoint(New Uri("http://www.updates.example/")).ConnectionLimit = 16
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
