@@ -60,10 +60,7 @@ Public Class ShaderModel : Implements IShader
         sILower = sosoTag("animation color lower bound") : sIUpper = sosoTag("animation color upper bound")
         AnimationFunction = sosoTag("animation function") : AnimationPeriod = sosoTag("animation period:seconds")
         flags = sosoTag(12)
-        Release(Base, default2d(0))
-        Release(Multi, default2d(0))
-        Release(Detail, default2d(2))
-        Release(Cube, defaultCube(2))
+        ReleaseTextures()
         If BaseMap > -1 Then
             Base = New Bitmap(magicMap.Library(BaseMap)).Texture(0, False)
         Else
@@ -116,6 +113,13 @@ Public Class ShaderModel : Implements IShader
     Public Sub Dispose()
         ' The Disposed checks let Dispose run more than once without disposing a texture twice.
         RemoveHandler shaderTag.TagHasChanged, AddressOf Changed
+        ReleaseTextures()
+    End Sub
+
+    ''' <summary>
+    ''' Disposes the loaded textures, but not the shared defaults that stand in for missing maps.
+    ''' </summary>
+    Private Sub ReleaseTextures()
         Release(Base, default2d(0))
         Release(Multi, default2d(0))
         Release(Detail, default2d(2))
