@@ -212,9 +212,6 @@ Module DirectX
         ElseIf CType(tViewport.Parent, Form).ClientRectangle.Width = 0 Then
             Exit Sub
         Else
-            ' Reset restores default device state, so this makes Render re-apply the view and
-            ' projection on the next frame.
-            Camera.Update = True
             presentParams.BackBufferHeight = tViewport.Height
             presentParams.BackBufferWidth = tViewport.Width
             ' D3DX line, font and effect objects must release their device resources before Reset.
@@ -371,6 +368,8 @@ Module DirectX
     Private Sub DeviceReset()
         Try
             xDevice.Reset(New SlimDX.Direct3D9.PresentParameters() {presentParams})
+            ' Reset restores default device state, so this makes Render re-apply the view and
+            ' projection on the next frame.
             Camera.Update = True
             lineDrawer.OnResetDevice()
             xFont.OnResetDevice()
