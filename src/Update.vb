@@ -17,7 +17,7 @@ Module Update
             Return False
         End Try
 
-        Dim loc As String = "http://www.updates.example/downloads/arsenic/updates/"
+        Dim loc As String = "https://www.updates.example/downloads/arsenic/updates/"
         Dim cversion As New Version(Application.ProductVersion)
         Using wClient As New Net.WebClient
 

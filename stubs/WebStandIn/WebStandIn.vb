@@ -1,5 +1,5 @@
-' Stands in for the two web servers the program talks to: the update site (HTTP, port 80) and the
-' bug tracker (HTTPS, port 443). /etc/hosts maps both host names to 127.0.0.1 (see setup.sh).
+' Stands in for the two web servers the program talks to: the update site and the bug tracker, both
+' HTTPS on port 443, told apart by path. /etc/hosts maps both host names to 127.0.0.1 (see setup.sh).
 Imports System.IO
 Imports System.Net
 Imports System.Net.Security
@@ -23,14 +23,12 @@ Public Class Server
     End Sub
 
     Public Sub Start()
-        For Each port In {80, 443}
-            Dim l As New TcpListener(IPAddress.Loopback, port)
-            l.Start()
-            listeners.Add(l)
-            Dim t As New Thread(Sub() AcceptLoop(l, port = 443))
-            t.IsBackground = True
-            t.Start()
-        Next
+        Dim l As New TcpListener(IPAddress.Loopback, 443)
+        l.Start()
+        listeners.Add(l)
+        Dim t As New Thread(Sub() AcceptLoop(l))
+        t.IsBackground = True
+        t.Start()
     End Sub
 
     Public Sub [Stop]()
@@ -40,26 +38,22 @@ Public Class Server
         listeners.Clear()
     End Sub
 
-    Private Sub AcceptLoop(l As TcpListener, secure As Boolean)
+    Private Sub AcceptLoop(l As TcpListener)
         Try
             Do
                 Dim c = l.AcceptTcpClient()
-                ThreadPool.QueueUserWorkItem(Sub() Serve(c, secure))
+                ThreadPool.QueueUserWorkItem(Sub() Serve(c))
             Loop
         Catch ex As SocketException
         Catch ex As ObjectDisposedException
         End Try
     End Sub
 
-    Private Sub Serve(c As TcpClient, secure As Boolean)
+    Private Sub Serve(c As TcpClient)
         Try
             Using c
-                Dim s As Stream = c.GetStream()
-                If secure Then
-                    Dim ssl As New SslStream(s)
-                    ssl.AuthenticateAsServer(cert, False, Global.System.Security.Authentication.SslProtocols.Tls12, False)
-                    s = ssl
-                End If
+                Dim s As New SslStream(c.GetStream())
+                s.AuthenticateAsServer(cert, False, Global.System.Security.Authentication.SslProtocols.Tls12, False)
                 Dim request = ReadLine(s).Split(" "c)
                 Dim headers As New Dictionary(Of String, String)(StringComparer.OrdinalIgnoreCase)
                 Dim line = ReadLine(s)
@@ -78,7 +72,7 @@ Public Class Server
                 Loop
                 Dim cookie As String = Nothing
                 headers.TryGetValue("Cookie", cookie)
-                If secure Then
+                If request(1).StartsWith(TrackerPath) Then
                     Tracker(s, request(0), request(1), cookie, Form(Encoding.ASCII.GetString(body)))
                 Else
                     Site(s, request(0), request(1))
@@ -181,7 +175,7 @@ Module Program
         Dim tasks = If(args.Length > 2, args(2), Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "tasks.txt"))
         Dim srv As New Server(Path.GetFullPath(args(0)), args(1), Path.GetFullPath(tasks))
         srv.Start()
-        Console.WriteLine("serving " & srv.UpdateFolder & " on port 80, tracker on port 443, tasks in " & srv.TasksFile)
+        Console.WriteLine("serving " & srv.UpdateFolder & " and the tracker on port 443, tasks in " & srv.TasksFile)
         Thread.Sleep(Timeout.Infinite)
     End Sub
 End Module

@@ -1,6 +1,6 @@
 Imports System.IO
 
-''' <summary>The web stand-in's server, started here on ports 80 and 443 (setup.sh must have run).</summary>
+''' <summary>The web stand-in's server, started here on port 443 (setup.sh must have run).</summary>
 Public Class WebSite
     Implements IDisposable
     Public ReadOnly Folder As String = Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), "arsenic-site-" & Path.GetRandomFileName())).FullName
@@ -8,11 +8,11 @@ Public Class WebSite
 
     Public Sub New()
         Dim dir = AppDomain.CurrentDomain.BaseDirectory
-        Do Until File.Exists(Path.Combine(dir, "stubs/WebStandIn/bin/tracker.pfx"))
-            If dir.Length <= 1 Then Throw New FileNotFoundException("tracker.pfx: run stubs/WebStandIn/setup.sh first")
+        Do Until File.Exists(Path.Combine(dir, "stubs/WebStandIn/bin/webstandin.pfx"))
+            If dir.Length <= 1 Then Throw New FileNotFoundException("webstandin.pfx: run stubs/WebStandIn/setup.sh first")
             dir = Path.GetDirectoryName(dir.TrimEnd("/"c))
         Loop
-        Server = New WebStandIn.Server(Folder, Path.Combine(dir, "stubs/WebStandIn/bin/tracker.pfx"), Path.Combine(Folder, "tasks.txt"))
+        Server = New WebStandIn.Server(Folder, Path.Combine(dir, "stubs/WebStandIn/bin/webstandin.pfx"), Path.Combine(Folder, "tasks.txt"))
         Server.Start()
     End Sub
 
@@ -116,7 +116,7 @@ Public Class WebTests
                                                    If wc.KilosPerSec > 0 AndAlso e.BytesReceived < e.TotalBytesToReceive Then seen.Add(wc.KilosPerSec & " " & wc.ETA)
                                                End Sub
         AddHandler wc.DownloadFileCompleted, Sub(s, e) done = True
-        wc.DownloadFileAsync("http://www.updates.example/downloads/arsenic/updates/big.bin")
+        wc.DownloadFileAsync("https://www.updates.example/downloads/arsenic/updates/big.bin")
         Dim until = Now.AddSeconds(30)
         Do Until done OrElse Now > until
             Application.DoEvents()
