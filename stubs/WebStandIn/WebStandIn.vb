@@ -13,7 +13,7 @@ Public Class Server
     Public Const TrackerPath As String = "/development/tracker/"
     Public UpdateFolder, TasksFile As String
     Private cert As X509Certificate2
-    Private listeners As New List(Of TcpListener)
+    Private listener As TcpListener
     Private sessions As New HashSet(Of String)
 
     Public Sub New(updateFolder As String, certFile As String, tasksFile As String)
@@ -23,19 +23,15 @@ Public Class Server
     End Sub
 
     Public Sub Start()
-        Dim l As New TcpListener(IPAddress.Loopback, 443)
-        l.Start()
-        listeners.Add(l)
-        Dim t As New Thread(Sub() AcceptLoop(l))
+        listener = New TcpListener(IPAddress.Loopback, 443)
+        listener.Start()
+        Dim t As New Thread(Sub() AcceptLoop(listener))
         t.IsBackground = True
         t.Start()
     End Sub
 
     Public Sub [Stop]()
-        For Each l In listeners
-            l.Stop()
-        Next
-        listeners.Clear()
+        listener.Stop()
     End Sub
 
     Private Sub AcceptLoop(l As TcpListener)
